@@ -1,0 +1,24 @@
+using System;
+
+namespace CyroVio.CodingTools
+{
+	public static class ArrayExtensions
+	{
+		public static double[] ToDoubleArray(this float[] value)
+		{
+			if (value == null)
+			{
+				// Fails on null rather than returning an empty array; an empty input still yields
+				// an empty array.
+				throw new ArgumentNullException(Strings.cs(-1749708108));
+			}
+			double[] array = new double[value.Length];
+			for (int i = 0; i < value.Length; i++)
+			{
+				// Each float widens to double with no loss of value.
+				array[i] = value[i];
+			}
+			return array;
+		}
+	}
+}

@@ -1,0 +1,68 @@
+Imports System.Xml.Serialization
+Imports pzExtensions
+
+<XmlType("InterfaceSettingsBase")> _
+Public MustInherit Class clsInterfaceSettingsBase
+    Implements IDescriptorBytes
+
+    ''' <summary>
+    ''' These byte values are what appears in the descriptor.
+    ''' </summary>
+    Public Enum enumTuneInterfaceID As Byte
+        Parallel = 1
+        ThreeWire = 2
+        SPI = 3
+    End Enum
+    <XmlIgnore()> _
+    Public MustOverride Property TuneInterfaceID As enumTuneInterfaceID
+    Public MustOverride ReadOnly Property UseSettingCount As Byte
+
+    <XmlAttribute("ID")> _
+    Public Property AsByteId As Byte
+        Get
+            AsByteId = Convert.ToByte(TuneInterfaceID)
+        End Get
+        Set(value As Byte)
+            TuneInterfaceID = CType(CObj(value), enumTuneInterfaceID)
+        End Set
+    End Property
+
+    <XmlAttribute()> Public Property UseInterface As Boolean
+
+    ''' <summary>
+    ''' The base form is only the one ID byte.
+    ''' </summary>
+    Public Overridable Function EncodeBytes() As Byte() Implements IDescriptorBytes.EncodeBytes
+        ReDim EncodeBytes(0)
+        EncodeBytes(0) = CByte(TuneInterfaceID)
+    End Function
+
+    ''' <summary>
+    ''' An unused interface writes nothing, so its ID byte is absent when decoding.
+    ''' </summary>
+    Public Sub ConditionalEncodeBytes(objByteList As List(Of Byte))
+
+        If UseInterface Then
+            objByteList.AddRange(EncodeBytes)
+        End If
+
+    End Sub
+
+    Public MustOverride Sub DecodeBytes(bytsBytes() As Byte, ByRef intOffset As Integer) Implements IDescriptorBytes.DecodeBytes
+
+    Public Sub ConditionalDecodeBytes(bytsBytes() As Byte, ByRef intOffset As Integer, ByRef intRemaining As Integer)
+
+        ' Matching is by ID byte at the offset. DecodeBytes is called after that byte is skipped.
+        ' On no match the offset is unchanged.
+        If bytsBytes(intOffset) = AsByteId AndAlso intRemaining > 0 Then
+            intOffset += 1
+            DecodeBytes(bytsBytes, intOffset)
+            UseInterface = True
+            intRemaining -= 1
+        Else
+            UseInterface = False
+        End If
+
+    End Sub
+
+End Class
