@@ -8,6 +8,7 @@ Namespace DataDisplay
     ''' other representations of discrete and continuous domains, a domain can be categorized as classification:
     ''' types of character strings, ordered collection of values, and Boolean and more or less can represents
     ''' the data.
+    ''' String, Date and Boolean are bracketed because they are Visual Basic keywords.
     ''' </summary>
     Public Enum ColumnDataType
         ''' <summary>

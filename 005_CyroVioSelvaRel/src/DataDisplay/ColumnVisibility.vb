@@ -33,6 +33,11 @@ Namespace DataDisplay
         ''' </summary>
         Both = Report Or Table
 
+        ''' <summary>
+        ''' All is 3, so both HasFlag(Table) and HasFlag(Report) are True for it.
+        ''' </summary>
+        All = Table Or Report
+
     End Enum
 
     ''' <summary>
