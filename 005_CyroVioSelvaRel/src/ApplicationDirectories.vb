@@ -53,7 +53,7 @@ Public Class ApplicationDirectories
         Dim currentMachineUserAppData As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), ManufacturerInfo.ManufacturerName)
         ' ProgramFiles is chosen only when both the OS and the process are 64-bit; a 32-bit
         ' process on 64-bit Windows gets ProgramFilesX86.
-        Dim myUserSpecificRoot As String = Environment.GetFolderPath(If(Environment.Is64BitOperatingSystem AndAlso Environment.Is64BitProcess, Environment.SpecialFolder.ProgramFiles, Environment.SpecialFolder.ProgramFilesX86)) & ManufacturerInfo.ManufacturerName
+        Dim myUserSpecificRoot As String = Environment.GetFolderPath(If(Environment.Is64BitOperatingSystem AndAlso Environment.Is64BitProcess, Environment.SpecialFolder.ProgramFiles, Environment.SpecialFolder.ProgramFilesX86))
 
         _manufacturerRoot = CreateNonTerminatedDirectoryInfo(allUsersLocation)
         ' Same path as ManufacturerRoot, but a separate DirectoryInfo instance.

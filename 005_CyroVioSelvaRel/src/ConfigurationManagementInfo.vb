@@ -17,9 +17,9 @@ Public Class ConfigurationManagementInfo
     ''' <summary>
     ''' The pattern requires three digits, three more digits, one whitespace and an uppercase
     ''' letter, then anything. For "123123 A ABC" the four groups are "123", "123", " A" and "
-    ''' ABC".
+    ''' ABC"; the first three together are "nnnnnn_w_star" ("123123 A"), the last is "w_star".
     ''' </summary>
-    Private Shared ReadOnly AssemblyNameRegex As New Regex("^(\d{3})(\d{3})(\s[A-Z])(.*)$")
+    Private Shared ReadOnly AssemblyNameRegex As New Regex("^(?<nnnnnn_w_star>(\d{3})(\d{3})(\s[A-Z]))(?<w_star>.*)$")
     Private m_softwareGroupId As String
     Private m_softwarePartId As String
     Private m_softwareName As String

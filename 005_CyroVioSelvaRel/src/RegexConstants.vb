@@ -18,7 +18,7 @@ Public NotInheritable Class RegexConstants
     ''' <summary>
     ''' The value may have a leading minus sign and is a decimal value with only one period.
     ''' </summary>
-    Public Const RegexDecimal As String = "^(-?(([0-9]*.[0-9]*)?|.[0-9]*|[0-9]*))$"
+    Public Const RegexDecimal As String = "^(-?(([0-9]*\.[0-9]*)?|\.[0-9]*|[0-9]*))$"
 
     ''' <summary>
     ''' Returns a regular expression for a hex number of the given number of nibbles, with or without the 0x or &amp;H prefix.
@@ -87,17 +87,17 @@ Public NotInheritable Class RegexConstants
     ''' <summary>
     ''' Regex for Date & Military Time or Date & Standard Time.
     ''' </summary>
-    Public Const RegexDateTime As String = "^((((0|)[1-9]|1[0-2])\/((0|)[1-9]|([1-2]|)\d|3[0-1])\/(19|20|21|)\d\d) ((^(((0|)[1-9]|1\d|2[0-3])\:[0-5]\d\:[0-5]\d)$)|(^(((0|)[1-9]|1[0-2])\:[0-5]\d\:[0-5]\d(|(\s|)(AM|am|Am|PM|pm|Pm)))$)))$"
+    Public Const RegexDateTime As String = "^((((0|)[1-9]|1[0-2])\/((0|)[1-9]|([1-2]|)\d|3[0-1])\/(19|20|21|)\d\d) (((((0|)[1-9]|1\d|2[0-3])\:[0-5]\d\:[0-5]\d))|((((0|)[1-9]|1[0-2])\:[0-5]\d\:[0-5]\d(|(\s|)(AM|am|Am|PM|pm|Pm))))))$"
 
     ''' <summary>
     ''' Regex for Date & Military Time
     ''' </summary>
-    Public Const RegexMilitaryOnlyDateTime As String = "^((((0|)[1-9]|1[0-2])\/((0|)[1-9]|([1-2]|)\d|3[0-1])\/(19|20|21|)\d\d) (^(((0|)[1-9]|1\d|2[0-3])\:[0-5]\d\:[0-5]\d)$))$"
+    Public Const RegexMilitaryOnlyDateTime As String = "^((((0|)[1-9]|1[0-2])\/((0|)[1-9]|([1-2]|)\d|3[0-1])\/(19|20|21|)\d\d) ((((0|)[1-9]|1\d|2[0-3])\:[0-5]\d\:[0-5]\d)))$"
 
     ''' <summary>
     ''' Regex for Date & Standard Time
     ''' </summary>
-    Public Const RegexStandardOnlyDateTime As String = "^((((0|)[1-9]|1[0-2])\/((0|)[1-9]|([1-2]|)\d|3[0-1])\/(19|20|21|)\d\d) (^(((0|)[1-9]|1[0-2])\:[0-5]\d\:[0-5]\d(|(\s|)(AM|am|Am|PM|pm|Pm)))$))$"
+    Public Const RegexStandardOnlyDateTime As String = "^((((0|)[1-9]|1[0-2])\/((0|)[1-9]|([1-2]|)\d|3[0-1])\/(19|20|21|)\d\d) ((((0|)[1-9]|1[0-2])\:[0-5]\d\:[0-5]\d(|(\s|)(AM|am|Am|PM|pm|Pm)))))$"
 
     ''' <summary>
     ''' Value begins with a letter and then has any number of letters, numbers, and underscores.  With an underscore being the only supported
