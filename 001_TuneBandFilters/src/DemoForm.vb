@@ -1,6 +1,6 @@
 Imports System.ComponentModel
 Imports pzFilterDescriptor
-Imports pzDemoController
+Imports pzFilterController
 Imports CyroVio
 Imports CyroVio.Logger.LibLogUtil.Logging
 
@@ -10,7 +10,7 @@ Public NotInheritable Class DemoForm
 
     Private Shared logger As ILog = LogProvider.GetCurrentClassLogger()
 
-    Private WithEvents DemoCtrl As clsDemoController
+    Private WithEvents DemoCtrl As clsFilterControllerFunctions
     Private ActiveIndexList As New List(Of Integer)
     Private ActiveFunction As ViewMode = ViewMode.None
     Private LowerActiveFlag As Integer
@@ -32,6 +32,18 @@ Public NotInheritable Class DemoForm
         LogoBox.Visible = False
 
         SetupForm()
+    End Sub
+
+#End Region
+
+#Region " Methods "
+
+    ''' <summary>
+    ''' Creates the filter controller and binds the filter data set.
+    ''' </summary>
+    Private Sub SetupForm()
+        DemoCtrl = New clsFilterControllerFunctions()
+        dsetFilterBindingSource.DataSource = dsetFilter1
     End Sub
 
 #End Region

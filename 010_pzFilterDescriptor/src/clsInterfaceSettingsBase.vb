@@ -9,9 +9,9 @@ Public MustInherit Class clsInterfaceSettingsBase
     ''' These byte values are what appears in the descriptor.
     ''' </summary>
     Public Enum enumTuneInterfaceID As Byte
-        Parallel = 1
-        ThreeWire = 2
-        SPI = 3
+        ParallelPortCollection = 1
+        TWS = 2
+        SPI_Interface = 3
     End Enum
     <XmlIgnore()> _
     Public MustOverride Property TuneInterfaceID As enumTuneInterfaceID
@@ -33,8 +33,7 @@ Public MustInherit Class clsInterfaceSettingsBase
     ''' The base form is only the one ID byte.
     ''' </summary>
     Public Overridable Function EncodeBytes() As Byte() Implements IDescriptorBytes.EncodeBytes
-        ReDim EncodeBytes(0)
-        EncodeBytes(0) = CByte(TuneInterfaceID)
+        EncodeBytes = New Byte() {CByte(TuneInterfaceID)}
     End Function
 
     ''' <summary>

@@ -11,7 +11,7 @@ Namespace My
         End Sub
 
         Protected Overrides Sub OnCreateMainForm()
-            Me.MainForm = Global.DemoForm
+            Me.MainForm = Global.TuneBandFilters.DemoForm
         End Sub
 
     End Class
