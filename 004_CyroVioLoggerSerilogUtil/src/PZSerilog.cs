@@ -21,8 +21,8 @@ namespace CyroVio.Logger.SerilogUtil
 
 		public static LogLevel LogLevel
 		{
-			get => _logginLevelSwitch.MinimumLevel;
-				set => _logginLevelSwitch.MinimumLevel = value; 
+			get => (LogLevel)_logginLevelSwitch.MinimumLevel;
+				set => _logginLevelSwitch.MinimumLevel = (LogEventLevel)value; 
 		}
 
 		private static FileInfo _configFile; // Gets set in Initialize()
@@ -57,7 +57,7 @@ namespace CyroVio.Logger.SerilogUtil
 			// ControlledBy comes after ReadFrom, so the switch overrides any minimum level set in
 			// the configuration file.
 			Log.Logger = new LoggerConfiguration()
-				.ReadFrom.AppSettings(settingsFilePath: configFile.FullName)
+				.ReadFrom.AppSettings(filePath: configFile.FullName)
 				.ReadFrom.AppSettings("ConfigFile", configFile.FullName) // #2 config file
 				.MinimumLevel.ControlledBy(_logginLevelSwitch)
 				.CreateLogger();
