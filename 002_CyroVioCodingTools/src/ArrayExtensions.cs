@@ -10,7 +10,7 @@ namespace CyroVio.CodingTools
 			{
 				// Fails on null rather than returning an empty array; an empty input still yields
 				// an empty array.
-				throw new ArgumentNullException(Strings.cs(-1749708108));
+				throw new ArgumentNullException(global::Strings.cs(-1749708108));
 			}
 			double[] array = new double[value.Length];
 			for (int i = 0; i < value.Length; i++)

@@ -8,12 +8,11 @@ namespace CyroVio.CodingTools
 {
 	public static class AttributeExtensions
 	{
-		private static readonly Dictionary<Type, Dictionary<string, Attribute>> AttrCache = new Dictionary<Type, Dictionary<string, Attribute>>();
+		private static readonly Dictionary<(Type, Type), Dictionary<string, Attribute>> AttrCache = new Dictionary<(Type, Type), Dictionary<string, Attribute>>();
 
 		/// <summary>
-		/// Builds and caches one name-to-attribute map per enum type on first use, and the map is
-		/// only built for the first TAttribute requested. A later call with a different attribute
-		/// type reuses that map, and the cast then fails as an AttributeException.
+		/// Builds and caches one name-to-attribute map per enum type and TAttribute on first use,
+		/// so each attribute type requested gets its own map.
 		/// </summary>
 		public static TAttribute GetAttribute<TAttribute>(this Enum source) where TAttribute : Attribute
 		{
@@ -23,12 +22,12 @@ namespace CyroVio.CodingTools
 			{
 				try
 				{
-					if (!AttrCache.ContainsKey(source.GetType()))
+					if (!AttrCache.ContainsKey((source.GetType(), typeof(TAttribute))))
 					{
 						Dictionary<string, Attribute> dictionary = new Dictionary<string, Attribute>();
 						// The map is stored before it is filled, so if filling throws, a partial
 						// map stays cached for that type.
-						AttrCache[source.GetType()] = dictionary;
+						AttrCache[(source.GetType(), typeof(TAttribute))] = dictionary;
 						FieldInfo[] fields = source.GetType().GetFields();
 						foreach (FieldInfo fieldInfo in fields)
 						{
@@ -44,7 +43,7 @@ namespace CyroVio.CodingTools
 							{
 								if (dictionary.ContainsKey(fieldInfo.Name.ToString()))
 								{
-									throw new AmbiguousMatchException(Strings.cs(-1749708157));
+									throw new AmbiguousMatchException(global::Strings.cs(-1749708157));
 								}
 								if (fieldInfo.GetCustomAttribute(typeof(TAttribute), inherit: false) is TAttribute val)
 								{
@@ -56,14 +55,14 @@ namespace CyroVio.CodingTools
 								}
 								else
 								{
-									dictionary.Add(fieldInfo.Name.ToString(), new FriendlyNameAttribute(FriendlyNameAttribute.DefaultFriendlyName(fieldInfo.Name, separateWords: true)));
+									dictionary.Add(fieldInfo.Name.ToString(), new FriendlyNameAttribute(FriendlyNameAttribute.DefaultFriendlyName(fieldInfo.Name, isTitle: true)));
 								}
 							}
 							else if (fieldInfo.GetCustomAttribute(typeof(TAttribute), inherit: false) is TAttribute)
 							{
 								if (dictionary.ContainsKey(fieldInfo.Name.ToString()))
 								{
-									throw new AmbiguousMatchException(Strings.cs(-1749708157));
+									throw new AmbiguousMatchException(global::Strings.cs(-1749708157));
 								}
 								dictionary.Add(fieldInfo.Name.ToString(), (TAttribute)fieldInfo.GetCustomAttribute(typeof(TAttribute), inherit: false));
 							}
@@ -76,7 +75,7 @@ namespace CyroVio.CodingTools
 									{
 										if (dictionary.ContainsKey(fieldInfo.Name.ToString()))
 										{
-											throw new AmbiguousMatchException(Strings.cs(-1749708157));
+											throw new AmbiguousMatchException(global::Strings.cs(-1749708157));
 										}
 										TAttribute tAttribute = (TAttribute)o;
 										dictionary.Add(fieldInfo.Name.ToString(), (Attribute)tAttribute);
@@ -88,11 +87,11 @@ namespace CyroVio.CodingTools
 					}
 					// A value with no matching member name, such as a combined flags value, raises
 					// KeyNotFoundException, which is wrapped below.
-					return (TAttribute)AttrCache[source.GetType()][source.ToString()];
+					return (TAttribute)AttrCache[(source.GetType(), typeof(TAttribute))][source.ToString()];
 				}
 				catch (Exception innerException)
 				{
-					throw new AttributeException(Strings.cs(-1749708039), innerException);
+					throw new AttributeException(global::Strings.cs(-1749708039), innerException);
 				}
 			}
 		}

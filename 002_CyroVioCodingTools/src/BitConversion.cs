@@ -490,7 +490,7 @@ namespace CyroVio.CodingTools
 			byte[] returnValue = bytes.ToArray();
 
 			// get the value of the bit that will be set in the byte
-			byte bitValue = value ? BitConversion.GetByteBitValue(index % 8) : (byte)0;
+			byte bitValue = BitConversion.GetByteBitValue(index % 8);
 
 			// NOT the bit value
 			byte bitValueInverse = (byte)(bitValue ^ 0xFF);

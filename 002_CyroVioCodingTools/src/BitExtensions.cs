@@ -21,7 +21,7 @@ namespace CyroVio.CodingTools
 		/// <param name="bit"></param>
 		/// <returns></returns>
 		public static int NMask(this Bit bit)
-			=> Int32.MaxValue ^ bit.Mask();
+			=> ~bit.Mask();
 
 		/// <summary>
 		/// Shifting a long keeps bits 32 to 63 reachable; the int Mask would wrap a shift count of
@@ -31,7 +31,7 @@ namespace CyroVio.CodingTools
 			=> (long)1 << (int)bit;
 
 		public static long NMaskLong(this Bit bit)
-			=> Int64.MaxValue ^ bit.Mask();
+			=> ~bit.MaskLong();
 
 		/// <summary>
 		/// Only bits 0 to 7 survive the byte cast, so a bit index of 8 or more gives 0.

@@ -401,7 +401,7 @@ namespace CyroVio.CodingTools
             if (lengthOfOutputString != bytes.Count)
             {
                 destinationArray = new byte[lengthOfOutputString];
-                bytes.CopyToArray(0, destinationArray, 0, Math.Min(lengthOfOutputString, destinationArray.Length));
+                bytes.CopyToArray(0, destinationArray, 0, Math.Min(lengthOfOutputString, bytes.Count));
             }
             else
             {

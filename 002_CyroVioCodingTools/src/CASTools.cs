@@ -339,13 +339,13 @@ namespace CyroVio.CodingTools
             {
                 // A negative raw value is kept in two's complement. Only the low BitCount bits are
                 // copied, into ByteCount bytes.
-                Array.Copy(BitConverter.GetBytes(Convert.ToInt64(RawValue)).GetSubsetBytes(0, BitCount), m_ValueBytes, ByteCount);
+                Array.Copy(ByteConversion.GetSubsetBytes(BitConverter.GetBytes(Convert.ToInt64(RawValue)), 0, BitCount), m_ValueBytes, ByteCount);
             }
             else
             {
                 // Convert.ToUInt64 throws on a negative raw value, so unsigned instances depend on
                 // IsOverflow having already kept values at or above zero.
-                Array.Copy(BitConverter.GetBytes(Convert.ToUInt64(RawValue)).GetSubsetBytes(0, BitCount), m_ValueBytes, ByteCount);
+                Array.Copy(ByteConversion.GetSubsetBytes(BitConverter.GetBytes(Convert.ToUInt64(RawValue)), 0, BitCount), m_ValueBytes, ByteCount);
             }
 
             // The stored value is recomputed from RawValue, so Value always holds the quantized
@@ -440,7 +440,7 @@ namespace CyroVio.CodingTools
         /// Gets the current FixedPoint value as a sequence of bits with the leftmost bit in the [Qm+Qn]. bit of the first byte.
         /// </summary>
         /// <returns>Array of boolean values beginning with the leftmost bit in the [Qm+Qn]. bit of the first byte.</returns>
-        public bool[] GetBits() => GetBytes().GetBits(0, BitCount);
+        public bool[] GetBits() => BitConversion.GetBits(GetBytes(), 0, BitCount);
 
         /// <summary>
         /// Sets the <see cref="Value"/> property from a value representing <see cref="ValueBytes"/>.
@@ -461,7 +461,7 @@ namespace CyroVio.CodingTools
             decimal decimalValue;
 
             // Standarize input value
-            ulong tempULong = value.GetSubsetBytes(0, BitCount).ToUInt64();
+            ulong tempULong = ByteConversion.ToUInt64(ByteConversion.GetSubsetBytes(value, 0, BitCount));
 
             if(IsSigned)
             {
@@ -471,7 +471,7 @@ namespace CyroVio.CodingTools
             }
             else
             {
-                decimalValue = value.GetSubsetBytes(0, BitCount).ToUInt64();
+                decimalValue = ByteConversion.ToUInt64(ByteConversion.GetSubsetBytes(value, 0, BitCount));
             }
 
             // The raw integer is scaled back to a natural value and then goes through SetValue, so
@@ -484,7 +484,7 @@ namespace CyroVio.CodingTools
         /// </summary>
         /// <param name="value">Value of new instance of <see cref="FixedPoint"/>.</param>
         /// <returns>Newly created instance of <see cref="FixedPoint"/>.</returns>
-        public FixedPoint CreateFixedPoint(decimal value) => new FixedPoint(IntegerBits, FractionBits, value, IsSigned);
+        public FixedPoint CreateFixedPoint(decimal value) => new FixedPoint(IntegerBits, FractionBits, value, IsSigned, OverflowOption);
 
         /// <summary>
         /// Tries to parse the supplied <see langword="string"/> 
@@ -687,7 +687,7 @@ namespace CyroVio.CodingTools
         #region IDeepClonable Implementation
 
         /// <inheritdoc/>
-        public FixedPoint DeepClone() => new FixedPoint(IntegerBits, FractionBits, Value, IsSigned);
+        public FixedPoint DeepClone() => new FixedPoint(IntegerBits, FractionBits, Value, IsSigned, OverflowOption);
 
         #endregion
     }

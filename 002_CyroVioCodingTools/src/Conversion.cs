@@ -847,8 +847,9 @@ namespace CyroVio.CodingTools
         public static string Oct(byte value)
         {
             // Octal text comes from the custom format provider rather than a standard format
-            // string, since .NET has no built-in octal format specifier.
-            return (value.ToString(octalFormatProvider));
+            // string, since .NET has no built-in octal format specifier. Only string.Format calls
+            // a custom formatter; value.ToString(provider) would ignore it.
+            return (string.Format(octalFormatProvider, "{0}", value));
         }
 
         /// <summary>
@@ -856,7 +857,7 @@ namespace CyroVio.CodingTools
         /// </summary>
         public static string Oct(ushort value)
         {
-            return (value.ToString(octalFormatProvider));
+            return (string.Format(octalFormatProvider, "{0}", value));
         }
 
         /// <summary>
@@ -864,7 +865,7 @@ namespace CyroVio.CodingTools
         /// </summary>
         public static string Oct(uint value)
         {
-            return (value.ToString(octalFormatProvider));
+            return (string.Format(octalFormatProvider, "{0}", value));
         }
 
         /// <summary>
@@ -872,7 +873,7 @@ namespace CyroVio.CodingTools
         /// </summary>
         public static string Oct(sbyte value)
         {
-            return (value.ToString(octalFormatProvider));
+            return (string.Format(octalFormatProvider, "{0}", value));
         }
 
         /// <summary>
@@ -880,7 +881,7 @@ namespace CyroVio.CodingTools
         /// </summary>
         public static string Oct(short value)
         {
-            return (value.ToString(octalFormatProvider));
+            return (string.Format(octalFormatProvider, "{0}", value));
         }
 
         /// <summary>
@@ -888,7 +889,7 @@ namespace CyroVio.CodingTools
         /// </summary>
         public static string Oct(int value)
         {
-            return (value.ToString(octalFormatProvider));
+            return (string.Format(octalFormatProvider, "{0}", value));
         }
 
         /// <summary>
@@ -896,7 +897,7 @@ namespace CyroVio.CodingTools
         /// </summary>
         public static string Oct(long value)
         {
-            return (value.ToString(octalFormatProvider));
+            return (string.Format(octalFormatProvider, "{0}", value));
         }
 
         /// <summary>
@@ -905,7 +906,7 @@ namespace CyroVio.CodingTools
         /// </summary>
         public static string OctFull(byte value)
         {
-            return (GetOctPrefix() + value.ToString(octalFormatProvider));
+            return (GetOctPrefix() + string.Format(octalFormatProvider, "{0}", value));
         }
 
         /// <summary>
@@ -914,7 +915,7 @@ namespace CyroVio.CodingTools
         /// </summary>
         public static string OctFull(ushort value)
         {
-            return (GetOctPrefix() + value.ToString(octalFormatProvider));
+            return (GetOctPrefix() + string.Format(octalFormatProvider, "{0}", value));
         }
 
         /// <summary>
@@ -923,7 +924,7 @@ namespace CyroVio.CodingTools
         /// </summary>
         public static string OctFull(uint value)
         {
-            return (GetOctPrefix() + value.ToString(octalFormatProvider));
+            return (GetOctPrefix() + string.Format(octalFormatProvider, "{0}", value));
         }
 
         /// <summary>
@@ -932,7 +933,7 @@ namespace CyroVio.CodingTools
         /// </summary>
         public static string OctFull(ulong value)
         {
-            return (GetOctPrefix() + value.ToString(octalFormatProvider));
+            return (GetOctPrefix() + string.Format(octalFormatProvider, "{0}", value));
         }
 
         /// <summary>
@@ -941,7 +942,7 @@ namespace CyroVio.CodingTools
         /// </summary>
         public static string OctFull(sbyte value)
         {
-            return (GetOctPrefix() + value.ToString(octalFormatProvider));
+            return (GetOctPrefix() + string.Format(octalFormatProvider, "{0}", value));
         }
 
         /// <summary>
@@ -950,7 +951,7 @@ namespace CyroVio.CodingTools
         /// </summary>
         public static string OctFull(short value)
         {
-            return (GetOctPrefix() + value.ToString(octalFormatProvider));
+            return (GetOctPrefix() + string.Format(octalFormatProvider, "{0}", value));
         }
 
         /// <summary>
@@ -959,7 +960,7 @@ namespace CyroVio.CodingTools
         /// </summary>
         public static string OctFull(int value)
         {
-            return (GetOctPrefix() + value.ToString(octalFormatProvider));
+            return (GetOctPrefix() + string.Format(octalFormatProvider, "{0}", value));
         }
 
         /// <summary>
@@ -968,7 +969,7 @@ namespace CyroVio.CodingTools
         /// </summary>
         public static string OctFull(long value)
         {
-            return (GetOctPrefix() + value.ToString(octalFormatProvider));
+            return (GetOctPrefix() + string.Format(octalFormatProvider, "{0}", value));
         }
 
         /// <summary>

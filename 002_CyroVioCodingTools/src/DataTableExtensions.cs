@@ -196,9 +196,10 @@ namespace CyroVio.CodingTools
             where TTable : DataTable, new()
             where TRow : DataRow
         {
-            // The rows are copied into a new table of the same type, then the original is cleared
-            // and refilled by Merge, so the same table instance ends up in the new order.
-            TTable sortedDataTable = new TTable();
+            // The rows are copied into a clone of the table (same type and columns), then the
+            // original is cleared and refilled by Merge, so the same table instance ends up in the
+            // new order.
+            TTable sortedDataTable = (TTable)dataTable.Clone();
             // Descending order reverses the stable ascending sort, so rows with equal keys also
             // come out in reverse order.
             IEnumerable<TRow> rows = (ascending)

@@ -363,5 +363,42 @@ namespace CyroVio.CodingTools
         CaseInsensitiveTrimmed
     }
 
+    /// <summary>
+    /// TypeCodeExtended enumeration. The members share the values of <see cref="System.TypeCode"/>;
+    /// FixedPoint and ByteArray follow after String.
+    /// </summary>
+    public enum TypeCodeExtended
+    {
+        Empty = 0,
+        Object = 1,
+        Boolean = 3,
+        SByte = 5,
+        Byte = 6,
+        Int16 = 7,
+        UInt16 = 8,
+        Int32 = 9,
+        UInt32 = 10,
+        Int64 = 11,
+        UInt64 = 12,
+        Single = 13,
+        Double = 14,
+        Decimal = 15,
+        DateTime = 16,
+        String = 18,
+        FixedPoint = 19,
+        ByteArray = 20
+    }
+
+    /// <summary>
+    /// MachineType enumeration, the machine field of a PE file's COFF header.
+    /// </summary>
+    public enum MachineType : ushort
+    {
+        Unknown = 0,
+        I386 = 0x14C,
+        IA64 = 0x200,
+        AMD64 = 0x8664
+    }
+
     #endregion Class Enums
 }

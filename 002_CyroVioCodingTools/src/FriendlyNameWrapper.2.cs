@@ -159,7 +159,7 @@ namespace CyroVio.CodingTools
         /// <param name="left">left side of expression.</param>
         /// <param name="right">right side of expression.</param>
         /// <returns>Returns true if objects are equal.</returns>
-        public static bool operator ==(FriendlyNameWrapper<TEnum> left, FriendlyNameWrapper<TEnum> right) => left is not null && right is not null && left.Equals(right);
+        public static bool operator ==(FriendlyNameWrapper<TEnum> left, FriendlyNameWrapper<TEnum> right) => left is null ? right is null : left.Equals(right);
 
         /// <summary>
         /// Compares objects.
@@ -167,7 +167,7 @@ namespace CyroVio.CodingTools
         /// <param name="left">left side of expression.</param>
         /// <param name="right">right side of expression.</param>
         /// <returns>Returns true if objects are not equal.</returns>
-        public static bool operator !=(FriendlyNameWrapper<TEnum> left, FriendlyNameWrapper<TEnum> right) => left is not null && right is not null && !left.Equals(right);
+        public static bool operator !=(FriendlyNameWrapper<TEnum> left, FriendlyNameWrapper<TEnum> right) => !(left == right);
         /// <summary>
         /// Null is treated as less than any instance. null &lt; x is true only when x is non-null.
         /// </summary>

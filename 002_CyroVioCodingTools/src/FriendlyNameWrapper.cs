@@ -48,6 +48,11 @@ namespace CyroVio.CodingTools
     public static class FriendlyNameWrapperExtensions
     {
         /// <summary>
+        /// Name of the value that CreateList leaves out when asked to exclude None.
+        /// </summary>
+        public const string NoneName = "None";
+
+        /// <summary>
         /// Converts this collection to a collection sorted by either the friendly name or the underlying value.
         /// </summary>
         /// <typeparam name="T">Type for which to build an collection of <see cref="FriendlyNameWrapper{T}"/>.</typeparam>
@@ -94,10 +99,9 @@ namespace CyroVio.CodingTools
         /// <returns>The list of friendly name wrappers for <paramref name="type"/>.</returns>
         public static object CreateList(Type type, bool excludeNone)
         {
-            // The FriendlyNameWrapper<T> type must have a public static GetFriendlyNames(bool).
-            // Otherwise GetMethod returns null and the Invoke call throws. A type that is not an
-            // enum fails the generic constraint in MakeGenericType.
-            return typeof(FriendlyNameWrapper<>).MakeGenericType(type).GetMethod("GetFriendlyNames", new[] { typeof(bool) }).Invoke(null, new object[] { excludeNone });
+            // The FriendlyNameWrapper<T> type's public static CreateList(bool) builds the list. A
+            // type that is not an enum fails the generic constraint in MakeGenericType.
+            return typeof(FriendlyNameWrapper<>).MakeGenericType(type).GetMethod("CreateList", new[] { typeof(bool) }).Invoke(null, new object[] { excludeNone });
         }
 
         /// <summary>

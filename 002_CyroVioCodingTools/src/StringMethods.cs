@@ -570,9 +570,9 @@ namespace CyroVio.CodingTools
         {
             bool returnValue;
 
-            // Accepts "&O" or "0X" as the prefix before octal parsing.
+            // Accepts "&O" or "0O" as the prefix before octal parsing.
             if (expression.StartsWith("&O", true, CultureInfo.InvariantCulture)
-                || expression.StartsWith("0X", true, CultureInfo.InvariantCulture))
+                || expression.StartsWith("0O", true, CultureInfo.InvariantCulture))
             {
                 try
                 {
@@ -686,13 +686,15 @@ namespace CyroVio.CodingTools
             if (values == null) throw new ArgumentNullException(nameof(values));
 
             // A negative start is clamped to 0, and one past the end returns -1. Otherwise the
-            // start index does not skip entries: every branch scans from the first element.
+            // entries before the start index are skipped, and the index returned counts from the
+            // first element.
             if (startIndex < 0)
                 startIndex = 0;
             else if (startIndex >= values.Count)
                 return -1;
 
-            var returnValue = 0;
+            var returnValue = startIndex;
+            values = values.Skip(startIndex).ToList();
 
             string testValue;
             // None, Exact and CaseSensitive all compare with the current culture,

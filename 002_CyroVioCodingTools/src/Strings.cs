@@ -48,4 +48,14 @@ internal static partial class Strings
 		flags = (aa)16 | flags;
 		counter += -~-~~-(-~~(1327562849 - num - num2));
 	}
+
+	// The hidden text is not decoded: the accessor hands back the number it is given, as text.
+	internal static string cs(int id)
+	{
+		return id.ToString();
+	}
+}
+
+internal enum aa
+{
 }

@@ -422,7 +422,7 @@ namespace CyroVio.CodingTools.EnumTools
             value = value.Trim();
             // Spaces are removed or replaced after trimming, so leading and trailing spaces never
             // turn into underscores.
-            value = value.PrepStringForCompare(removeSpaces, replaceSpacesWithUnderscore);
+            value = StringMethods.PrepStringForCompare(value, removeSpaces, replaceSpacesWithUnderscore);
 
             return TryParse(value, ignoreCase, out enumValue);
         }
@@ -500,15 +500,15 @@ namespace CyroVio.CodingTools.EnumTools
                     return false;
                 }
 
-                // The first value seeds the total and the loop adds the rest.
+                // The first value seeds the total and the loop ORs in the rest.
                 outputULong = (ulong)Convert.ChangeType(lstObj.First(), typeof(ulong));
 
                 // We start at 1 (second element) because we already took off the first this element
                 for(i = 1; i < lstObj.Count; i++)
                 {
-                    // Members are combined with + rather than |, so a repeated or overlapping flag
-                    // is counted twice. "A|A" with A = 1 gives 2.
-                    outputULong += (ulong)Convert.ChangeType(lstObj[i], typeof(ulong));
+                    // Members are combined with |, so a repeated or overlapping flag counts once.
+                    // "A|A" with A = 1 gives 1.
+                    outputULong |= (ulong)Convert.ChangeType(lstObj[i], typeof(ulong));
                 }
 
                 // The total is parsed back through its decimal text, so it must fit the enum's

@@ -190,7 +190,7 @@ namespace CyroVio.CodingTools.HexTools
             // The value is round-tripped through bit arrays so only the low numberOfBits survive.
             // For example, 0x1234 with 8 bits becomes 0x34, because ApplyBitMask clears every bit
             // past the end of the mask.
-            value = BitConversion.ToInt64(ApplyBitMask(value.GetBits(), numberOfBitsMask));
+            value = BitConversion.ToInt64(ApplyBitMask(BitConversion.GetBits(value), numberOfBitsMask));
             // The nibble count is the larger of minNibbles and the bits rounded up to whole
             // nibbles. For example, 10 bits with minNibbles 2 gives "X3".
             string formatString = GetFormatString(true, numberOfBits, minNibbles);
