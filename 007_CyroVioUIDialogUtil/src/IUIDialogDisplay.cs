@@ -95,11 +95,11 @@ namespace CyroVio.UIDialogUtil
 		PZDialogResult ShowMessageModal(string text, string caption, Exception exception, bool logUserResponse);
 		PZDialogResult ShowMessageModal(object owner, string text, string caption, Exception exception);
 		PZDialogResult ShowMessageModal(object owner, string text, string caption, Exception exception, bool logUserResponse);
-		(PZDialogResult result, FileInfo fileInfo, FileInfo[] multiSelectFiles) ShowOpenFileDialog(ShowFileDialogSettings settings);
-		(PZDialogResult result, FileInfo fileInfo, FileInfo[] multiSelectFiles) ShowOpenFileDialog(ShowFileDialogSettings settings, bool logUserResponse);
-		(PZDialogResult result, FileInfo fileInfo, FileInfo[] multiSelectFiles) ShowSaveFileDialog(ShowFileDialogSettings settings);
-		(PZDialogResult result, FileInfo fileInfo, FileInfo[] multiSelectFiles) ShowSaveFileDialog(ShowFileDialogSettings settings, bool logUserResponse);
-		(PZDialogResult result, DirectoryInfo directory) ShowDirectoryDialog(string title, string initialDirectory);
-		(PZDialogResult result, DirectoryInfo directory) ShowDirectoryDialog(string title, string initialDirectory, bool logUserResponse);
+		(PZDialogResult result, FileInfo selectedFile, FileInfo[] selectedFiles) ShowOpenFileDialog(ShowFileDialogSettings settings);
+		(PZDialogResult result, FileInfo selectedFile, FileInfo[] selectedFiles) ShowOpenFileDialog(ShowFileDialogSettings settings, bool logUserResponse);
+		(PZDialogResult result, FileInfo selectedFile, FileInfo[] selectedFiles) ShowSaveFileDialog(ShowFileDialogSettings settings);
+		(PZDialogResult result, FileInfo selectedFile, FileInfo[] selectedFiles) ShowSaveFileDialog(ShowFileDialogSettings settings, bool logUserResponse);
+		(PZDialogResult result, DirectoryInfo selectedDirectory) ShowDirectoryDialog(string title, string initialDirectory);
+		(PZDialogResult result, DirectoryInfo selectedDirectory) ShowDirectoryDialog(string title, string initialDirectory, bool logUserResponse);
 	}
 }

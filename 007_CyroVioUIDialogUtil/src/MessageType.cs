@@ -63,6 +63,8 @@ namespace CyroVio.UIDialogUtil
 		Asterisk = 64,
 		/// <summary>The message box contains a symbol consisting of a lowercase letter i in a circle.</summary>
 		Information = 64,
+		/// <summary>The message box contains a shield symbol.</summary>
+		Shield,
 	}
 
 	/// <summary>Specifies the type of a message shown to the user.</summary>

@@ -45,6 +45,9 @@ public sealed class ModalDetailedMessageBoxForm : Form
         InitializeButtons();
 
         InitializeIcon();
+
+        // Focus can only move once the form is shown, so the default button is focused then.
+        Shown += (_, _) => FocusDefaultButton();
     }
 
     #endregion Public Constructors
