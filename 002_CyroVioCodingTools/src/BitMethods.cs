@@ -116,18 +116,9 @@ namespace CyroVio.CodingTools
 		/// <returns>signed 16-bit integer containing the high word.</returns>
 		public static Int16 HiWordOfDoubleWord(int doubleWord)
 		{
-			// sign-extend the integer
-			long tmp = Math.Abs(doubleWord);
-			// For a negative input, bit 31 is set on the absolute value, which gives sign and
-			// magnitude rather than two's complement; -1 gives 0x80000001.
-			if (doubleWord < 0)
-				tmp |= 0x80000000;
-
-			// truncate the top 32 bits
-			tmp &= 0xffffffff;
-
-			// get the high word
-			return (Int16)(tmp >> 16);
+			// sign-extend the integer: the arithmetic shift keeps the two's-complement sign, so
+			// 0xFFFE0000 gives -2.
+			return (Int16)(doubleWord >> 16);
 		}
 
 		/// <summary>
@@ -318,7 +309,10 @@ namespace CyroVio.CodingTools
 			return value ^ mask;
 		}
 
-		public static ulong InvertBits(ulong value, int startBitIndex = 0, int numberOfBits = 63)
+		/// <summary>
+		/// All 64 bits are inverted by default, since ulong has no sign bit to keep.
+		/// </summary>
+		public static ulong InvertBits(ulong value, int startBitIndex = 0, int numberOfBits = 64)
 		{
 			if (value < 0)
 				throw new ArgumentOutOfRangeException(nameof(value), nameof(value) + " cannot be less than 0.");

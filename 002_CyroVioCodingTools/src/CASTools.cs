@@ -398,11 +398,13 @@ namespace CyroVio.CodingTools
                     maxByteCountVal = Math.Round(value * Pow2toQn) * Pow2toMQn;
                     if(maxByteCountVal > MaxValue || maxByteCountVal < MinValue)
                     {
-                        // Out-of-range values wrap modulo 2^BitCount on the raw count. For Q4.4
-                        // unsigned, 17 gives raw 272, and 272 % 256 = 16, which is 1.0. The C# %
-                        // operator keeps the sign of the dividend, so a negative input stays
-                        // negative after wrapping.
-                        return ((maxByteCountVal * Pow2toQn) % QModuloFactor) * Pow2toMQn;
+                        // Out-of-range values wrap modulo 2^BitCount on the raw count, into the
+                        // type's range (two's complement when signed). For Q4.4 unsigned, 17 gives
+                        // raw 272, and 272 % 256 = 16, which is 1.0; signed, 9 gives -7.
+                        var rawCount = (maxByteCountVal * Pow2toQn) % QModuloFactor;
+                        if(rawCount < 0) rawCount += QModuloFactor;
+                        if(IsSigned && rawCount >= QModuloFactor / 2) rawCount -= QModuloFactor;
+                        return rawCount * Pow2toMQn;
                     }
                     break;
 

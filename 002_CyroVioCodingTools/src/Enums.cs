@@ -144,7 +144,7 @@ namespace CyroVio.CodingTools
         /// <summary>
         ///     Fixed point data type.
         /// </summary>
-        [DataTypeAttribute("FixedPoint", "FixedPoint", DataTypeSize.None, TypeCodeExtended.Object)]
+        [DataTypeAttribute("FixedPoint", "FixedPoint", DataTypeSize.None, TypeCodeExtended.FixedPoint)]
         FixedPoint,
 
         /// <summary>

@@ -39,6 +39,7 @@ namespace CyroVio.CodingTools.Tests
             Assert.Equal(new byte[] { 0xF0, 0x0F }, HexUtil.CreateByteBitMask(2, 4, 8));
             var states = HexUtil.ParseBitStateString("0,1,2,3");
             Assert.Equal(new[] { false, false, true, true }, states.Active);
+            Assert.Equal(new[] { false, true, false, true }, states.State);
             string outer = DataPayloadPattern.OuterDelimiter;
             Assert.Equal(new[] { true, false, true }, HexUtil.ParseDefaultBitString(outer + "1,0,1" + outer));
             Assert.Throws<ArgumentOutOfRangeException>(() => HexUtil.MaskString(4, 4, 6, true));
@@ -108,6 +109,9 @@ namespace CyroVio.CodingTools.Tests
             Assert.Equal(0xF0, BitMethods.MaskedShift(0xFF, 4, 4, 4));
             Assert.Equal((byte)0x12, BitMethods.HiByteOfWord(0x1234));
             Assert.Equal((byte)0x34, BitMethods.LoByteOfWord(0x1234));
+            Assert.Equal((short)-2, BitMethods.HiWordOfDoubleWord(unchecked((int)0xFFFE0000)));
+            Assert.Equal(short.MinValue, BitMethods.HiWordOfDoubleWord(int.MinValue));
+            Assert.Equal(ulong.MaxValue, BitMethods.InvertBits(0UL));
             Assert.Equal(8, Bit.Bit3.Mask());
             Assert.Equal(0x80000000L, Bit.Bit31.MaskLong());
             Assert.Equal((byte)0xF7, Bit.Bit3.NMaskByte());
@@ -165,6 +169,8 @@ namespace CyroVio.CodingTools.Tests
             Assert.False(FixedPoint.TryParse("x", 4, 4, true, out _));
             Assert.Throws<OverflowException>(() => q.Value = 8m);
             Assert.Equal(1m, new FixedPoint(4, 4, 17m, false, OverflowOption.Overflow).Value);
+            Assert.Equal(-7m, new FixedPoint(4, 4, 9m, true, OverflowOption.Overflow).Value);
+            Assert.Equal(15m, new FixedPoint(4, 4, -1m, false, OverflowOption.Overflow).Value);
             Assert.Equal(7.9375m, new FixedPoint(4, 4, 100m, true, OverflowOption.OverflowLimit).Value);
         }
 
@@ -180,6 +186,7 @@ namespace CyroVio.CodingTools.Tests
             Assert.Equal(DataType.ByteArray, DataTypeExtensions.GetIntegerType(9, false));
             Assert.Equal(typeof(ulong), typeof(ulong).GetDataType().GetSystemType());
             Assert.True(DataType.ByteArray.IsArray());
+            Assert.True(DataType.FixedPoint.IsFixedPoint());
             Assert.False(DataType.Decimal.LimitTo64BitRegister());
         }
 

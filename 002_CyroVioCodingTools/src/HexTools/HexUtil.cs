@@ -685,7 +685,7 @@ namespace CyroVio.CodingTools.HexTools
                 s > 1    // 0,1 = toggle state when active, 2 = settle low, 3 = settle high, 
                 ).ToArray();
             var stateBits = rvBits.Select(s =>
-                 s > 1     // 0,1 = toggle state when active, 2 = settle low, 3 = settle high, 
+                 (s & 1) == 1     // the low bit: 3 = settle high, 2 = settle low
             ).ToArray();
             return (activeBits, stateBits);
         }
