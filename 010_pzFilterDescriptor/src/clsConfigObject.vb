@@ -192,7 +192,7 @@ Public Class clsTunebands
         intOffset += 1
 
         ' A count of 0 skips the loop and leaves the list empty.
-        For i As Byte = 1 To intTunebandCount
+        For i As Integer = 1 To intTunebandCount
             Dim tune As New clsTuneband
             tune.DecodeBytes(bytsBytes, intOffset)
             Add(tune)
@@ -233,7 +233,7 @@ Public Class clsTunewords
         Dim intTuneCount As Byte = bytsBytes(intOffset)
         intOffset += 1
 
-        For i As Byte = 1 To intTuneCount
+        For i As Integer = 1 To intTuneCount
             Dim tune As New clsTuneWord
             tune.DecodeBytes(bytsBytes, intOffset)
             Add(tune)

@@ -173,6 +173,8 @@ Public Class clsFilterDescriptor
         'If there are more than 16 bytes remaining for the descriptor, there are tunewords
         If bytsBytes.Length - intOffset > &H10 Then
             Tunewords.DecodeBytes(bytsBytes, intOffset)
+        Else
+            Tunewords.Clear()
         End If
 
         'Check remaining bytes

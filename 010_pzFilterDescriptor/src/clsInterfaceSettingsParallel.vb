@@ -64,7 +64,7 @@ Imports pzExtensions
         ''' numbers unchanged.
         ''' </summary>
         IMF_Features = DuplicateInfo + 1
-        CSB = IMF_Features + 1
+        CSB = PinPurpose
 
 #End Region
 

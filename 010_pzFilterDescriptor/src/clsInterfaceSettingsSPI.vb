@@ -27,7 +27,7 @@ Public Class clsInterfaceSettingsSPI
         PortR_OutputMaskAndSet = 15
         PinPurpose = 16
         IMF_Features = 17
-        CSB = 18
+        CSB = PinPurpose
     End Enum
 
     ''' <summary>

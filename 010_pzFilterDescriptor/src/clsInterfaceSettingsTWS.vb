@@ -63,7 +63,7 @@ Imports System.Xml.Serialization
         PortE_OutputMaskAndSet  'Unsigned: E0-E15 GPIO Masks where 1's bits are configured as outputs, and bits set to 1 are set to 1. 0's are read-only inputs.
         PortR_OutputMaskAndSet  'Unsigned: R0-R15 GPIO Masks where 1's bits are configured as outputs, and bits set to 1 are set to 1. 0's are read-only inputs.
         PinPurpose              'Unsigned: IPortPortPinID & IPin-Purpose. PortPinID & PurposeID.
-        SClk
+        SClk = PinPurpose
     End Enum
 
     ''' <summary>

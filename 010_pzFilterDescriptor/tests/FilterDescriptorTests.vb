@@ -74,13 +74,52 @@ Public Class FilterDescriptorTests
             objStream.Position = 0
             Dim strXml As String = New StreamReader(objStream).ReadToEnd()
             Assert.Contains("<FilterDescriptor ", strXml)
-            Assert.Contains("<PinPurpose Type=""UInt16"" ID=""18"" UseSetting=""false"">0</PinPurpose>", strXml)
+            Assert.Contains("<PinPurpose Type=""UInt16"" ID=""16"" UseSetting=""false"">0</PinPurpose>", strXml)
             objStream.Position = 0
             Dim objLoaded As clsFilterDescriptor = DirectCast(objSerializer.Deserialize(objStream), clsFilterDescriptor)
             AssertSameValues(objDescriptor, objLoaded)
-            ' The template's unused CSB pin purpose keeps its ID through XML.
-            Assert.Equal(clsInterfaceSettingsSPI.enumSettingID.CSB, objLoaded.TuneInterfaces.SPI.PinPurposes.Single().ID)
+            ' The template's unused CSB pin purpose keeps the pin purpose ID through XML.
+            Assert.Equal(clsInterfaceSettingsSPI.enumSettingID.PinPurpose, objLoaded.TuneInterfaces.SPI.PinPurposes.Single().ID)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub TemplatePinPurposesInUse_RoundTripThroughBytesAndXml()
+        Dim objSource As clsFilterDescriptor = clsFilterDescriptor.CreateTemplate()
+        With objSource.TuneInterfaces
+            .Parallel.UseInterface = True : .Parallel.PinPurposes(0).UseSetting = True : .Parallel.PinPurposes(0).PortPinID = 4 : .Parallel.PinPurposes(0).PurposeID = 3
+            .SPI.UseInterface = True : .SPI.PinPurposes(0).UseSetting = True : .SPI.PinPurposes(0).PortPinID = 7 : .SPI.PinPurposes(0).PurposeID = 2
+            .TWS.UseInterface = True : .TWS.PinPurposes(0).UseSetting = True : .TWS.PinPurposes(0).PortPinID = 2 : .TWS.PinPurposes(0).PurposeID = 1
+        End With
+        Dim fnPins = Function(objDescriptor As clsFilterDescriptor) New UShort() {objDescriptor.TuneInterfaces.Parallel.PinPurposes.Single().Value, objDescriptor.TuneInterfaces.SPI.PinPurposes.Single().Value, objDescriptor.TuneInterfaces.TWS.PinPurposes.Single().Value}
+
+        Assert.Equal(New UShort() {&H403US, &H702US, &H201US}, fnPins(Decode(objSource.EncodeBytes())))
+        Dim objSerializer As New XmlSerializer(GetType(clsFilterDescriptor))
+        Using objStream As New MemoryStream
+            objSerializer.Serialize(objStream, objSource)
+            objStream.Position = 0
+            Assert.Equal(fnPins(objSource), fnPins(DirectCast(objSerializer.Deserialize(objStream), clsFilterDescriptor)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Decode_CountByte255_DecodesAllTunebandsAndTunewords()
+        Dim objSource As clsFilterDescriptor = clsFilterDescriptor.CreateTemplate()
+        For intIndex As Integer = 1 To 254
+            objSource.Tunebands.Add(New clsTuneband With {.FrequencyLow = CUInt(intIndex)})
+            objSource.Tunewords.Add(New clsTuneWord With {.Word = CUShort(intIndex)})
+        Next
+        Dim objDecoded As clsFilterDescriptor = Decode(objSource.EncodeBytes())
+        Assert.Equal(Tuple.Create(255, 255, 254UI, 254US), Tuple.Create(objDecoded.Tunebands.Count, objDecoded.Tunewords.Count, objDecoded.Tunebands(254).FrequencyLow, objDecoded.Tunewords(254).Word))
+    End Sub
+
+    <Fact>
+    Public Sub Decode_NoTunewords_EmptiesTheTargetsTunewords()
+        Dim objSource As clsFilterDescriptor = clsFilterDescriptor.CreateTemplate()
+        objSource.Tunewords.Clear()
+        Dim objTarget As clsFilterDescriptor = clsFilterDescriptor.CreateTemplate()
+        objTarget.DecodeBytes(objSource.EncodeBytes(), 0)
+        Assert.Empty(objTarget.Tunewords)
     End Sub
 
     <Theory>
