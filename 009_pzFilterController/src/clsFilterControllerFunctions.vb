@@ -946,7 +946,7 @@ Public Class clsFilterControllerFunctions
     Public Function ReadInputPort(ByVal PortPin As PortPinMap, ByRef pinSet As Boolean) As Boolean
 
         Dim bResult As Boolean = False                ' func result
-        Dim cBuffer() As Byte = Nothing                                   ' pin map
+        Dim cBuffer() As Byte = {CByte(PortPin)}                          ' pin map
 
         ' transmit the command
         If _objSerialPort.TransmitPacket(MsgCommand.mcReadInputPort, cBuffer) Then

@@ -119,6 +119,8 @@ Public Class FilterControllerTests
         Assert.True(Ctrl.ReadFaultStatus(booReady))
         Assert.True(Ctrl.TuneTuneInterface(1000, 7))
         Assert.True(Ctrl.ReadInputPort(clsFilterControllerFunctions.PortPinMap.PORTD0, booReady)) : Assert.True(booReady)
+        ' Only the tune-ready pin is high, so the answer is that of the pin sent.
+        Assert.True(Ctrl.ReadInputPort(clsFilterControllerFunctions.PortPinMap.PORTE0, booReady)) : Assert.False(booReady)
     End Sub
 
     <Fact>

@@ -48,7 +48,8 @@ Public Module FilterControllerStandIn
     Private mintVCCIO_mV As Integer
     Private mbooPower As Boolean
 
-    ' A fault is latched at power-up and cleared when read. The input port shows tune ready.
+    ' A fault is latched at power-up and cleared when read. The tune-ready line is input pin
+    ' PORTD0 (pin map 1); the other input pins read low.
     Private mbooFault As Boolean = True
     Private mbooTuneReady As Boolean
     Private mbytTuneInterface As Byte()
@@ -214,8 +215,8 @@ Public Module FilterControllerStandIn
                     Next
                 Case 82
                     mbooEEPROMWriteProtect = bytArgs(0) <> 0
-                Case 96 ' input port: the tune-ready line
-                    bytReply = {If(mbooTuneReady, CByte(1), CByte(0))}
+                Case 96 ' input port: the level of the pin asked for; a frame without the pin is refused
+                    bytReply = {If(bytArgs(0) = 1 AndAlso mbooTuneReady, CByte(1), CByte(0))}
                 Case 97
                     mbytTuneInterface = bytArgs
                     mbooTuneReady = False
