@@ -44,6 +44,7 @@ namespace CyroVio.Logger.SerilogUtil.Tests
 			ILog logger = Initialize(LogLevel.Info, "logs/app.txt", "logs/app.json");
 			logger.InfoFormat("Hello {0}", 42);
 			PZSerilog.CloseAndFlush();
+			logger.Info("after close");
 
 			Assert.Equal(Path.Combine(_folder, "logs", "app.txt"), PZSerilog.TextFile.FullName);
 			Assert.Equal("INF Hello 42" + Environment.NewLine, File.ReadAllText(PZSerilog.TextFile.FullName));

@@ -44,7 +44,8 @@ internal static class Program
                 PZMessageBoxButton.YesNoCancel, PZMessageBoxIcon.Question, PZMessageBoxDefaultButton.Button2);
             Console.WriteLine($"Detailed Yes/No/Cancel, Button2 default: {detailed}");
 
-            DialogDisplay.Singleton.ShowMessageModeless("First modeless message");
+            // The first modeless message comes from a worker thread; the log window is still made on the UI thread.
+            await Task.Run(() => DialogDisplay.Singleton.ShowMessageModeless("First modeless message, from a worker thread"));
             DialogDisplay.Singleton.ShowMessageModeless("Second modeless message");
             var log = Application.OpenForms["LogWindow"];
             Console.WriteLine($"Log window visible {log.Visible}, text: {log.Controls[0].Text.Replace(Environment.NewLine, "|")}");

@@ -24,6 +24,7 @@ public class DialogTests
 {
     private static readonly Lazy<Thread> UiThread = new(StartUiThread);
     private static readonly ConcurrentQueue<string> Closed = new();
+    private static string shownDetails;
     private static Form owner;
     private static IUIDialogDisplay Display => DialogDisplay.Singleton;
 
@@ -60,6 +61,12 @@ public class DialogTests
         var dialog = Application.OpenForms.Cast<Form>().LastOrDefault(f => f.Visible && f.Modal);
         if (dialog == null) return;
         var focused = dialog.ActiveControl;
+        if (dialog.Controls.Find("showDetailsCheckBox", true).FirstOrDefault() is CheckBox showDetails)
+        {
+            showDetails.Checked = true;
+            var details = dialog.Controls.Find("textDetails", true).Single();
+            shownDetails = details.Visible ? details.Text : null;
+        }
         Closed.Enqueue($"{dialog.Text}|{focused?.Text}|{!dialog.InvokeRequired}");
         var button = focused as IButtonControl ?? (focused?.Text.Length > 0 ? dialog.AcceptButton : null);
         if (button != null) button.PerformClick(); else dialog.Close();
@@ -153,20 +160,22 @@ public class DialogTests
     {
         Assert.Equal(expected, Display.ShowMessageModal("Save the changes?", "Detailed", "Three filters changed.", buttons, icon, defaultButton));
         Assert.Equal(new[] { $"Detailed|{focused}|True" }, Closed);
+        Assert.Equal("Three filters changed.", shownDetails);
     }
 
     [Fact]
-    public void ModelessMessages_AppendToLogWindow_WhichHidesOnClose()
+    public void ModelessMessages_FromWorkerThenUi_AppendToLogWindowOnUiThread_WhichHidesOnClose()
     {
+        // The first message comes from this worker thread; the window must still be made on the UI thread.
+        Assert.True(System.Threading.Tasks.Task.Run(() => Display.ShowMessageModeless("first")).Wait(10000));
         Form log = null;
-        OnUi(() =>
+        Assert.True(System.Threading.Tasks.Task.Run(() => OnUi(() =>
         {
-            Display.ShowMessageModeless("first");
             Display.ShowMessageModeless("second");
             log = Application.OpenForms["LogWindow"];
-        });
+        })).Wait(10000));
         var nl = Environment.NewLine;
-        Assert.True(log.Visible);
+        Assert.True(log.Visible && log.InvokeRequired);
         Assert.EndsWith($"first{nl}{nl}second", log.Controls[0].Text);
         OnUi(log.Close);
         Assert.False(log.Visible || log.IsDisposed);

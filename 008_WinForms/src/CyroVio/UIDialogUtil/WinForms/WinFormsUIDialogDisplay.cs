@@ -41,12 +41,13 @@ public class WinFormsUIDialogDisplay : UIDialogDisplay
     }
 
     /// <summary>
-    /// The log window is created on the thread of the first call, so that call belongs on the UI
-    /// thread.
+    /// Runs on the UI thread, so the log window is always created and owned there whichever
+    /// thread calls first; the window is shown modeless, so the call returns without waiting for
+    /// the user.
     /// </summary>
     public override void ShowMessageModeless(string text)
     {
-        LogWindow.GetInstance().ShowLog(text);
+        OnUIThread(() => { LogWindow.GetInstance().ShowLog(text); return true; });
     }
 
     /// <summary>
