@@ -4,6 +4,7 @@ using System.ComponentModel;
 using System.IO;
 using System.Linq;
 using System.Threading;
+using System.Threading.Tasks;
 using System.Windows.Forms;
 using CyroVio.SelvaRel;
 using CyroVio.SynchronizationContextUtil;
@@ -167,9 +168,9 @@ public class DialogTests
     public void ModelessMessages_FromWorkerThenUi_AppendToLogWindowOnUiThread_WhichHidesOnClose()
     {
         // The first message comes from this worker thread; the window must still be made on the UI thread.
-        Assert.True(System.Threading.Tasks.Task.Run(() => Display.ShowMessageModeless("first")).Wait(10000));
+        Assert.True(Task.Run(() => Display.ShowMessageModeless("first")).Wait(10000));
         Form log = null;
-        Assert.True(System.Threading.Tasks.Task.Run(() => OnUi(() =>
+        Assert.True(Task.Run(() => OnUi(() =>
         {
             Display.ShowMessageModeless("second");
             log = Application.OpenForms["LogWindow"];
