@@ -728,9 +728,8 @@ namespace CyroVio.CodingTools
                 ret = new byte[cb];
                 unm = Marshal.AllocHGlobal(cb);
 
-                // StructureToPtr is called with fDeleteOld true, so the freshly allocated block is
-                // treated as holding an old structure.
-                Marshal.StructureToPtr(value, unm, true);
+                // The block is freshly allocated and holds no old structure to delete.
+                Marshal.StructureToPtr(value, unm, false);
                 Marshal.Copy(unm, ret, 0, cb);
             }
             finally
@@ -787,10 +786,9 @@ namespace CyroVio.CodingTools
                 case DataType.AsciiString:
                     return Encoding.ASCII.GetBytes((string)(dynamic)value);
                 case DataType.DateTime:
-                    // DateTime is written as raw ticks, but the DateTime case of ConvertToType
-                    // reads the 8 bytes as milliseconds after 1980-01-01. The two formats do not
-                    // round-trip.
-                    return BitConverter.GetBytes(((DateTime)(dynamic)value).Ticks);
+                    // DateTime is written as milliseconds after 1980-01-01, as the DateTime case of
+                    // ConvertToType reads the 8 bytes.
+                    return BitConverter.GetBytes((long)(((DateTime)(dynamic)value) - new DateTime(1980, 1, 1)).TotalMilliseconds);
                 case DataType.FixedPoint:
                     return ((FixedPoint)(dynamic)value).GetBytes();
                 case DataType.ByteArray:

@@ -108,12 +108,18 @@ namespace CyroVio.CodingTools
                 else
                 {
                     // Conversion falls back to the TypeConverter for T, so string to int and
-                    // similar pairs succeed here; a failing ConvertFrom throws instead of
-                    // returning false.
+                    // similar pairs succeed here; a failing ConvertFrom returns false.
                     var converter = TypeDescriptor.GetConverter(typeof(T));
                     if (converter.CanConvertFrom(obj.GetType()))
                     {
-                        result = (T)converter.ConvertFrom(obj);
+                        try
+                        {
+                            result = (T)converter.ConvertFrom(obj);
+                        }
+                        catch (Exception)
+                        {
+                            return false;
+                        }
                     }
                     else return false;
 

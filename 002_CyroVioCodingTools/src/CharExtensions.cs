@@ -54,13 +54,12 @@ namespace CyroVio.CodingTools
         public static byte ToAscii(
             this char value)
         {
-            // Characters above 0xFF are rejected, but 0x80 to 0xFF still pass; ASCII encoding
-            // turns those into the replacement byte '?'.
+            // Characters above 0xFF are rejected; 0x80 to 0xFF keep their code through Latin-1.
             if (value > 0x00ff)
                 throw new ArgumentOutOfRangeException(nameof(value));
 
             return
-                Encoding.ASCII.GetBytes(
+                Encoding.GetEncoding("iso-8859-1").GetBytes(
                     value.ToString())[0];
         }
 

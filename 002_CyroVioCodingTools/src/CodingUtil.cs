@@ -196,9 +196,9 @@ namespace CyroVio.CodingTools
                     true;
             }
 
-            // This only catches what the two ordinal checks missed, which can happen when
-            // ignoreCase is false.
-            if (bool.TryParse(
+            // With ignoreCase the ordinal checks already caught every casing; without it,
+            // bool.TryParse would accept any casing, so it is skipped.
+            if (ignoreCase && bool.TryParse(
                 trimmedValue,
                 out booleanValue))
                 return
@@ -242,13 +242,13 @@ namespace CyroVio.CodingTools
                 return MachineType.Unknown;
             }
 
-            var fs =
+            using var fs =
                 new System.IO.FileStream(
                     dllPath,
                     System.IO.FileMode.Open,
                     System.IO.FileAccess.Read);
 
-            var br =
+            using var br =
                 new System.IO.BinaryReader(fs);
 
             // Offset 0x3C in the DOS header holds the file offset of the PE signature.
@@ -277,7 +277,7 @@ namespace CyroVio.CodingTools
                 (MachineType)
                     br.ReadUInt16();
 
-            // The streams are closed only on success; an exception above skips these lines.
+            // An exception above still closes the streams through the using declarations.
             br.Close();
             fs.Close();
 

@@ -111,7 +111,7 @@ namespace CyroVio.CodingTools
 
         internal static Encoding GetDefaultEncoding()
         {
-            return Encoding.Default;
+            return Encoding.GetEncoding(GetAnsiCodePage());
         }
 
 
@@ -142,8 +142,8 @@ namespace CyroVio.CodingTools
             // From: http://support.microsoft.com/kb/171874
             try
             {
-                // Unlike Chr, which uses the current culture's ANSI code page, this encodes with
-                // Encoding.Default, so the two can disagree on the same machine.
+                // Like Chr, this encodes with the current culture's ANSI code page, so the two
+                // agree.
                 enc = GetDefaultEncoding();
                 char[] characters = { character };
                 // In a single-byte encoding the char always becomes exactly one byte, and that

@@ -81,9 +81,10 @@ namespace CyroVio.CodingTools
         /// <returns>Returns an integer value that indicates less than (-1), equal (0) or greater than (1).</returns>
         public int CompareTo(FriendlyNameWrapper<TEnum> other)
         {
+            // Null sorts before any instance.
             if (other is null)
             {
-                throw new ArgumentNullException(nameof(other));
+                return 1;
             }
 
             // The enum value decides the order. The name only breaks ties between equal values, so

@@ -923,7 +923,7 @@ namespace CyroVio.CodingTools
 
             // obj2 is walked by a manual enumerator kept in step with the foreach over obj1. Equal
             // counts were checked above, so Current is valid on every pass.
-            var enumerator = obj2.GetEnumerator();
+            using var enumerator = obj2.GetEnumerator();
             enumerator.MoveNext();
             foreach (var item in obj1)
             {

@@ -36,6 +36,9 @@ namespace CyroVio.CodingTools
             }
             else
             {
+                // Arguments that are not integral, such as strings or dates, get default formatting.
+                if (!(arg is sbyte || arg is byte || arg is short || arg is ushort || arg is int || arg is uint || arg is long || arg is ulong)) return null;
+
                 string binaryValue = ConvertUnsignedIntegralToBinaryString(arg);
 
                 // An empty or missing format means plain binary with no padding.
@@ -169,8 +172,7 @@ namespace CyroVio.CodingTools
 
         /// <summary>
         /// Negative signed inputs come out in two's complement, e.g. sbyte -1 becomes "11111111"
-        /// through the byte cast. A null argument throws NullReferenceException in the message
-        /// rather than ArgumentException.
+        /// through the byte cast.
         /// </summary>
         private static String ConvertUnsignedIntegralToBinaryString(object arg)
         {

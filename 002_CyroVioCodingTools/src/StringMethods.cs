@@ -147,9 +147,10 @@ namespace CyroVio.CodingTools
         {
             // Inserts a space before an uppercase letter that follows a lowercase one, or that
             // starts a new word after a run of capitals, so "HTMLParser" becomes "HTML Parser".
-            var wordifyRegex = new Regex(@"(?<=[a-z])(?<x>[A-Z])|(?<=.)(?<x>[A-Z])(?=[a-z])");
-            // Matches only a whole string that still looks camel case after the first pass; when
-            // it matches, the whole string is replaced by a single space.
+            // Letters of any script count, so "fooÄbc" becomes "foo Äbc".
+            var wordifyRegex = new Regex(@"(?<=\p{Ll})(?<x>\p{Lu})|(?<=.)(?<x>\p{Lu})(?=\p{Ll})");
+            // Matches only a whole string that still looks camel case after the first pass, which
+            // leaves none; when it matches, the whole string is replaced by a single space.
             var camelWordifyTester = new Regex(@"\A(?<Word>\p{Ll}+)((\p{Lu}\p{Ll}+)+)\z");
 
             return camelWordifyTester.Replace(wordifyRegex.Replace(pascalCaseString, " ${x}"), " ");

@@ -42,8 +42,9 @@ namespace CyroVio.CodingTools
                 return false;
             }
 
-            // Get an entry point of current application domain
-            MethodInfo entryPoint = Assembly.GetEntryAssembly().EntryPoint;
+            // Get an entry point of current application domain; a host without an entry
+            // assembly, such as a test runner's domain, has none.
+            MethodInfo entryPoint = Assembly.GetEntryAssembly()?.EntryPoint;
 
             // Enumerate stack frames from the bottom (beginning of the thread)
             var stackFrames = new StackTrace().GetFrames();
@@ -55,7 +56,7 @@ namespace CyroVio.CodingTools
                 var methodInfo = stackFrame.GetMethod();
 
                 // If stack frame points to the entry method of application
-                if (entryPoint == methodInfo)
+                if (entryPoint != null && entryPoint == methodInfo)
                 {
                     return true;
                 }
@@ -83,9 +84,9 @@ namespace CyroVio.CodingTools
                 foreach (var frame in new StackTrace().GetFrames())
                 {
                     // A frame counts when its declaring type carries any attribute from the listed
-                    // test framework namespace; a frame with no declaring type would throw here.
-                    if (frame.GetMethod().DeclaringType.GetCustomAttributes(false).Any(
-                        e => testFrameworkNames.Any(frm => e.GetType().FullName.Contains(frm))))
+                    // test framework namespace; a frame with no declaring type does not count.
+                    if (frame.GetMethod()?.DeclaringType?.GetCustomAttributes(false).Any(
+                        e => testFrameworkNames.Any(frm => e.GetType().FullName.Contains(frm))) == true)
                     {
                         isUnitTest = true;
                         break;

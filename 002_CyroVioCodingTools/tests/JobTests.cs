@@ -56,7 +56,7 @@ namespace CyroVio.CodingTools.Tests
 
         [Theory]
         [InlineData(HexSpacing.None, "0504030201")]
-        [InlineData(HexSpacing.BetweenNibbles, "05 04 03 02 01")]
+        [InlineData(HexSpacing.BetweenNibbles, "0 5 0 4 0 3 0 2 0 1")]
         [InlineData(HexSpacing.Between2Nibbles, "05 04 03 02 01")]
         [InlineData(HexSpacing.Between4Nibbles, "0504 0302 01")]
         [InlineData(HexSpacing.Between8Nibbles, "05040302 01")]
@@ -83,6 +83,8 @@ namespace CyroVio.CodingTools.Tests
             Assert.Equal(15, Conversion.OctParse("0o17", out int _));
             Assert.Equal(42, Cast.DynamicCast<int>("42"));
             Assert.True("7".TryCast(out int seven) && seven == 7);
+            Assert.False("x".TryCast(out int _));
+            Assert.Equal('\u00E9', Conversion.Chr(Conversion.Asc('\u00E9')));
         }
 
         [Fact]
@@ -142,6 +144,8 @@ namespace CyroVio.CodingTools.Tests
             IReadOnlyCollection<byte> source = new byte[] { 9, 1, 0, 0, 0 };
             Assert.Equal(1, source.ToInt32(1));
             Assert.Throws<ArgumentOutOfRangeException>(() => source.ToInt32(2));
+            var date = new DateTime(2020, 5, 17, 10, 30, 0);
+            Assert.Equal(date, ByteConversion.ConvertToType<DateTime>(ByteConversion.GetBytes(date)));
         }
 
         [Fact]
@@ -216,6 +220,9 @@ namespace CyroVio.CodingTools.Tests
             Assert.True(mask.GetFlagValue("Method"));
             Assert.False(mask.GetFlagValue("Class"));
             Assert.Equal((long)AttributeTargets.Method, mask.GetBitValues());
+            var copy = new EnumBitMask<AttributeTargets>();
+            mask.CopyTo(ref copy);
+            Assert.Equal((long)AttributeTargets.Method, copy.GetBitValues());
         }
 
         [Fact]
@@ -250,6 +257,7 @@ namespace CyroVio.CodingTools.Tests
         public void T16_StringUtilities()
         {
             Assert.Equal("Max Value", "MaxValue".Wordify());
+            Assert.Equal("foo \u00C4bc", "foo\u00C4bc".Wordify());
             Assert.Equal("A_B_C", StringMethods.NameStringFormat("a  b__c"));
             Assert.Equal(new[] { "1", "23", "45" }, "12345".Split(2, false));
             Assert.True(StringMethods.IsHex("0x1F", out int hex) && hex == 31);
@@ -287,6 +295,7 @@ namespace CyroVio.CodingTools.Tests
             Assert.Equal("00000101", string.Format(f, "{0:b08}", 5));
             Assert.Equal("0000_0101", string.Format(f, "{0:0000_0000}", (byte)5));
             Assert.Equal("11111111", string.Format(f, "{0:b}", (sbyte)-1));
+            Assert.Equal("101 abc", string.Format(f, "{0:b} {1}", 5, "abc"));
             Assert.Equal(165UL, NumericStatics.ParseBinaryStringToUInt64("0b1010_0101"));
             Assert.True(NumericHelper.IsNumeric("12"));
             Assert.Equal(7.0, NumericHelper.Val("7 kg"));
@@ -300,6 +309,7 @@ namespace CyroVio.CodingTools.Tests
             Assert.True(CodingUtil.ToBoolean("2"));
             Assert.Null(CodingUtil.ToBoolean("x"));
             Assert.True(CodingUtil.TryParseBoolean(" TRUE ", true, out bool b) && b);
+            Assert.False(CodingUtil.TryParseBoolean("true", false, out bool _));
             Assert.Equal(new[] { "a", "b" }, CodingUtil.ConvertToLines("a\r\n\nb"));
             Assert.False(Task.Run(() => ThreadUtils.IsMainThread()).Result);
             var watch = Stopwatch.StartNew();

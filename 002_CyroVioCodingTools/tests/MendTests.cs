@@ -4,6 +4,7 @@ using System.ComponentModel;
 using System.Data;
 using System.IO;
 using System.Linq;
+using System.Threading;
 using CyroVio.CodingTools.EnumTools;
 using CyroVio.CodingTools.HexTools;
 using Xunit;
@@ -245,6 +246,38 @@ namespace CyroVio.CodingTools.Tests
         {
             Assert.True(text.TryParse(true, removeSpaces, underscore, out StringMatchCriteria value));
             Assert.Equal(expected, value);
+        }
+
+        [Fact]
+        public void EnumMethods_NamesBlanksAndCombinedValues()
+        {
+            Assert.Equal(Shade.DarkRed, EnumMethods.ValueToEnum<Shade>("DarkRed"));
+            Assert.False(" ".TryParse(true, true, false, out Shade _));
+            Assert.Null((AttributeTargets.Class | AttributeTargets.Method).GetAttributeOfType<DescriptionAttribute>());
+        }
+
+        [Fact]
+        public void ThreadUtils_HostWithoutEntryAssembly()
+        {
+            var domain = AppDomain.CreateDomain("NoEntryAssembly", null, AppDomain.CurrentDomain.SetupInformation);
+            try
+            {
+                var thread = new Thread(() => domain.DoCallBack(CheckThreadUtils));
+                thread.SetApartmentState(ApartmentState.STA);
+                thread.Start();
+                thread.Join();
+                Assert.Equal("False", domain.GetData("result"));
+            }
+            finally { AppDomain.Unload(domain); }
+        }
+
+        // Runs on an STA thread in a domain with no entry assembly.
+        private static void CheckThreadUtils()
+        {
+            string result;
+            try { result = ThreadUtils.IsMainThread().ToString(); }
+            catch (Exception e) { result = e.GetType().Name; }
+            AppDomain.CurrentDomain.SetData("result", result);
         }
 
         [Theory]

@@ -126,7 +126,9 @@ namespace CyroVio.CodingTools.EnumTools
                     continue;
                 }
 
-                to.SetFlagValue(from.GetFlagValue(name), name);
+                // A composite name that from holds only in part is left to its single-bit names.
+                if (from.GetFlagValue(name) || (from.GetBitValues() & from.GetEnumConstantInInt64(name)) == 0)
+                    to.SetFlagValue(from.GetFlagValue(name), name);
             }
         }
     }

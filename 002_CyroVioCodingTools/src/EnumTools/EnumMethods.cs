@@ -228,10 +228,10 @@ namespace CyroVio.CodingTools.EnumTools
         public static T ValueToEnum<T>(object value)
         {
             // Enum.IsDefined throws when value is null or is not of the enum's underlying type.
-            // For a string value it checks the name.
+            // For a string value it checks the name, and the name is parsed.
             if(Enum.IsDefined(typeof(T), value))
             {
-                return (T)value;
+                return value is string name ? (T)Enum.Parse(typeof(T), name) : (T)value;
             }
 
             throw new ArgumentOutOfRangeException($"Invalid string passed to '{CodingUtil.GetMethodName()}'. Value '{value}' not valid for enum type {typeof(T)}.");
@@ -245,8 +245,8 @@ namespace CyroVio.CodingTools.EnumTools
             // Convert.ToInt32 throws for enum values that do not fit in an int.
             int x = Convert.ToInt32(value);
             // A power of two has exactly one set bit, so x & (x - 1) clears it to 0. For 8 & 7 the
-            // result is 0. Zero also passes this test.
-            return (x & (x - 1)) == 0;
+            // result is 0. Zero has no bit set, so it is no single flag.
+            return x != 0 && (x & (x - 1)) == 0;
         }
 
         /// <summary>
@@ -317,8 +317,7 @@ namespace CyroVio.CodingTools.EnumTools
                 throw new ArgumentNullException(nameof(value));
             }
 
-            // TryParse throws ArgumentNullException for whitespace-only input before any match is
-            // tried.
+            // Whitespace-only input fails TryParse and ends in ArgumentException below.
             if(TryParse(value, ignoreCase, removeSpaces, replaceSpacesWithUnderscore, out TEnum eValue))
             {
                 return eValue;
@@ -351,8 +350,7 @@ namespace CyroVio.CodingTools.EnumTools
         public static bool TryParse<TEnum>(this string value, bool ignoreCase, out TEnum enumValue)
             where TEnum : struct, System.Enum
         {
-            // Null and whitespace return false here, while the four-flag overload throws for the
-            // same input.
+            // Null and whitespace return false.
             if(Convert.IsDBNull(value) || string.IsNullOrWhiteSpace(value))
             {
                 enumValue = default;
@@ -411,11 +409,11 @@ namespace CyroVio.CodingTools.EnumTools
                                            out TEnum enumValue)
           where TEnum : struct, System.Enum
         {
-            // Unlike the shorter overloads, this one throws on null or whitespace input instead of
-            // returning false.
+            // Null and whitespace return false, as in the shorter overloads.
             if(string.IsNullOrWhiteSpace(value))
             {
-                throw new ArgumentNullException(nameof(value));
+                enumValue = default;
+                return false;
             }
 
             // Trim and remove unnecessary characters.
@@ -538,9 +536,9 @@ namespace CyroVio.CodingTools.EnumTools
             var type = enumVal.GetType();
             string underlying = enumVal.ToString();
             // This looks up a field named by ToString. For a combined or undefined value there is
-            // no such member, and memInfo[0] throws IndexOutOfRangeException.
+            // no such member, so no attribute is found.
             MemberInfo[] memInfo = type.GetMember(underlying);
-            var attributes = memInfo[0].GetCustomAttributes(typeof(T), false);
+            var attributes = memInfo.Length > 0 ? memInfo[0].GetCustomAttributes(typeof(T), false) : new object[0];
             // Returns null when the member has no attribute of type T. Only the first attribute
             // found is returned.
             return (attributes.Length > 0) ? (T)attributes[0] : null;

@@ -18,7 +18,7 @@ namespace CyroVio.CodingTools.HexTools
                     // element first, so { 0x01, 0x02 } becomes "0201".
                     return string.Join(string.Empty, values.Select(a => a.ToString("X2")).Reverse());
                 case HexSpacing.BetweenNibbles:
-                    return string.Join(" ", values.Select(a => a.ToString("X2")).Reverse());
+                    return string.Join(" ", values.Reverse().SelectMany(a => a.ToString("X2")));
                 case HexSpacing.Between2Nibbles:
                     return string.Join(" ", values.Reverse().Select(a => a.ToString("X2")));
                 case HexSpacing.Between4Nibbles:

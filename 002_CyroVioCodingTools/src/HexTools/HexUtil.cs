@@ -1036,7 +1036,7 @@ namespace CyroVio.CodingTools.HexTools
             if (string.IsNullOrWhiteSpace(hexValue)) return Array.Empty<byte>();
             // StartsWithHexPrefix validates the text, but this method goes on even when it returns
             // false. Non-hex text then fails in byte.Parse.
-            if (StartsWithHexPrefix(hexValue)) hexValue = hexValue.Substring(2);
+            if (StartsWithHexPrefix(hexValue)) hexValue = hexValue.Trim().Substring(2);
             var hexSections = hexValue.Split(2, false);
             // Reversal puts the lowest-order byte at index 0.
             Array.Reverse(hexSections);
