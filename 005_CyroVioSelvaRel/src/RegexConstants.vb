@@ -58,10 +58,10 @@ Public NotInheritable Class RegexConstants
 
     ''' <summary>
     ''' Regexes the military time.  Not Validated Means:
-    ''' The first value can be 1-9 or 01-09.  This seems inconsistent; however, in terms of the RegEx there is a difference between 9
+    ''' The first value can be 0-9 or 00-09.  This seems inconsistent; however, in terms of the RegEx there is a difference between 9
     ''' and 09 for the military time representation. Hours can only be 0-23; Minutes can only 0-59, Seconds can only be 0-59;
     ''' </summary>
-    Public Const RegexMilitaryTime As String = "^(((0|)[1-9]|1\d|2[0-3])\:[0-5]\d\:[0-5]\d)$"
+    Public Const RegexMilitaryTime As String = "^(((0|)\d|1\d|2[0-3])\:[0-5]\d\:[0-5]\d)$"
 
     ''' <summary>
     ''' Regexes the standard time.  Not Validated Means:
@@ -82,17 +82,17 @@ Public NotInheritable Class RegexConstants
     ''' <summary>
     ''' The military time expression without the start and end anchors.
     ''' </summary>
-    Public Const RegexMilitaryTimeBase As String = "((0|)[1-9]|1\d|2[0-3])\:[0-5]\d\:[0-5]\d"
+    Public Const RegexMilitaryTimeBase As String = "((0|)\d|1\d|2[0-3])\:[0-5]\d\:[0-5]\d"
 
     ''' <summary>
     ''' Regex for Date & Military Time or Date & Standard Time.
     ''' </summary>
-    Public Const RegexDateTime As String = "^((((0|)[1-9]|1[0-2])\/((0|)[1-9]|([1-2]|)\d|3[0-1])\/(19|20|21|)\d\d) (((((0|)[1-9]|1\d|2[0-3])\:[0-5]\d\:[0-5]\d))|((((0|)[1-9]|1[0-2])\:[0-5]\d\:[0-5]\d(|(\s|)(AM|am|Am|PM|pm|Pm))))))$"
+    Public Const RegexDateTime As String = "^((((0|)[1-9]|1[0-2])\/((0|)[1-9]|([1-2]|)\d|3[0-1])\/(19|20|21|)\d\d) (((((0|)\d|1\d|2[0-3])\:[0-5]\d\:[0-5]\d))|((((0|)[1-9]|1[0-2])\:[0-5]\d\:[0-5]\d(|(\s|)(AM|am|Am|PM|pm|Pm))))))$"
 
     ''' <summary>
     ''' Regex for Date & Military Time
     ''' </summary>
-    Public Const RegexMilitaryOnlyDateTime As String = "^((((0|)[1-9]|1[0-2])\/((0|)[1-9]|([1-2]|)\d|3[0-1])\/(19|20|21|)\d\d) ((((0|)[1-9]|1\d|2[0-3])\:[0-5]\d\:[0-5]\d)))$"
+    Public Const RegexMilitaryOnlyDateTime As String = "^((((0|)[1-9]|1[0-2])\/((0|)[1-9]|([1-2]|)\d|3[0-1])\/(19|20|21|)\d\d) ((((0|)\d|1\d|2[0-3])\:[0-5]\d\:[0-5]\d)))$"
 
     ''' <summary>
     ''' Regex for Date & Standard Time

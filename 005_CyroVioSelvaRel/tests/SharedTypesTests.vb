@@ -111,6 +111,11 @@ Public Class SharedTypesTests
     <InlineData(RegexConstants.RegexDateTime, "1/2/2020", False)>
     <InlineData(RegexConstants.RegexMilitaryOnlyDateTime, "1/2/2020 13:45:00", True)>
     <InlineData(RegexConstants.RegexMilitaryOnlyDateTime, "1/2/2020 1:45:00 PM", False)>
+    <InlineData(RegexConstants.RegexMilitaryTime, "00:30:00", True)>
+    <InlineData(RegexConstants.RegexMilitaryTime, "0:30:00", True)>
+    <InlineData(RegexConstants.RegexMilitaryTime, "24:00:00", False)>
+    <InlineData(RegexConstants.RegexMilitaryOnlyDateTime, "1/2/2020 00:30:00", True)>
+    <InlineData(RegexConstants.RegexDateTime, "1/2/2020 0:30:00", True)>
     <InlineData(RegexConstants.RegexStandardOnlyDateTime, "1/2/2020 1:45:00 pm", True)>
     <InlineData(RegexConstants.RegexStandardOnlyDateTime, "1/2/2020 13:45:00", False)>
     <InlineData(RegexConstants.RegexMonthDayYear, "13/2/2020", False)>
