@@ -447,7 +447,7 @@ Public Class clsSerialPort
 
         ' Loop until are finished decoding the packet or until timeout has expired
         Do
-            ' Reads whatever is waiting, up to ReadBufferSize bytes. Errors come back as 0 after a
+            ' Reads whatever is waiting, up to ReadBufferSize bytes. Errors are rethrown after a
             ' message box.
             intBytesRead = ReadBytesNoSyncLock(bytReceiveBuffer)
 
@@ -470,7 +470,7 @@ Public Class clsSerialPort
         ' If we get to this point and have not built an entire packet, then timeout
         If eState <> enumReceiveState.Done Then
             ' The loop runs past the deadline while reads keep returning bytes. It ends only on a
-            ' read of 0 after the deadline, or on Done.
+            ' read of 0 after the deadline, on Done, or on a read error, which is rethrown.
             Throw New TimeoutException(StringResources.fg(1243592202))
         Else
             ' The payload starts at offset 5, after P, Z, the command and the two length bytes. A
@@ -530,19 +530,20 @@ Public Class clsSerialPort
     '-------------------------------------------------------------------------------
     Private Shared Sub UpdateState_ZeroOrMore_PeekForP(ByRef eState As enumReceiveState, _
         ByVal bytBuffer As Byte(), _
-        ByVal intBufferLength As Integer, _
+        ByRef intBufferLength As Integer, _
         ByRef intIndex As Integer)
 
-        If eState = enumReceiveState.IdleP AndAlso intBufferLength > intIndex Then
-            ' A first byte other than 80 sets Reset. The next batch then starts a new buffer from
-            ' index 0, and the rest of this batch is not parsed.
+        Do While eState = enumReceiveState.IdleP AndAlso intBufferLength > intIndex
+            ' A byte other than 80 before the frame start is dropped from the buffer, so the frame
+            ' still starts at index 0 and the rest of the batch is parsed.
             If bytBuffer(intIndex) = 80 Then
                 intIndex = intIndex + 1
                 eState = enumReceiveState.IdleZ
             Else
-                eState = enumReceiveState.Reset
+                intBufferLength -= 1
+                Array.Copy(bytBuffer, intIndex + 1, bytBuffer, intIndex, intBufferLength - intIndex)
             End If
-        End If
+        Loop
 
         If eState = enumReceiveState.IdleZ AndAlso intBufferLength > intIndex Then
             ' A P that is not followed by Z throws, rather than searching for the next P.
@@ -636,7 +637,7 @@ Public Class clsSerialPort
     '           bytBuffer -- An array of type Byte for holding the data.
     'Returns:   The number of bytes read.
     'Notes:     Calls the underlying System.IO.Ports
-    '           read method.  Errors are shown to the user and 0 is returned.
+    '           read method.  Errors are shown to the user and then rethrown.
     '-------------------------------------------------------------------------------
     Private Function ReadBytesNoSyncLock(ByRef bytBuffer As Byte()) As Integer
         Try
@@ -644,24 +645,24 @@ Public Class clsSerialPort
             Return objSerialPort.Read(bytBuffer, 0, objSerialPort.ReadBufferSize)
         Catch e As System.ArgumentNullException
             MessageBox.Show(StringResources.fg(1243591138))
-            Return 0
+            Throw
         Catch e As System.InvalidOperationException
             MessageBox.Show(String.Format(StringResources.fg(1243591107), objSerialPort.PortName))
-            Return 0
+            Throw
         Catch e As System.ArgumentOutOfRangeException
             MessageBox.Show(StringResources.fg(1243591073))
-            Return 0
+            Throw
         Catch e As System.ArgumentException
             MessageBox.Show(String.Format(StringResources.fg(1243592315), _
             bytBuffer.Length, _
             objSerialPort.ReadBufferSize))
-            Return 0
+            Throw
         Catch e As System.TimeoutException
-            ' A read timeout shows a message box and returns 0, so the caller's loop keeps going
-            ' instead of seeing the exception.
+            ' A read timeout shows a message box and then reaches the caller, so a receive that
+            ' waits with no limit still ends when nothing arrives.
             MessageBox.Show(String.Format(StringResources.fg(1243592251), _
             objSerialPort.ReadTimeout))
-            Return 0
+            Throw
         End Try
     End Function
 

@@ -177,6 +177,51 @@ Public Class FilterControllerTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ReplyAfterStrayByteInSameBatchIsRead()
+        ' The test plays the device: after the ack, a stray byte and then a valid version reply.
+        Using objLine As New StandInLine(False),
+              objDevice As New FileStream(objLine.DevicePath, FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite, 1)
+            Dim objCtrl As New clsFilterControllerFunctions, bytVersion As Byte
+            objCtrl.Connect(objLine.PortName)
+            Threading.Tasks.Task.Run(Sub()
+                                         objDevice.ReadByte()
+                                         objDevice.Write({6, &H55, 80, 90, 10, 1, 0, 3, CByte(80 Xor 90 Xor 10 Xor 1 Xor 3)}, 0, 9)
+                                         objDevice.Flush()
+                                     End Sub)
+            Assert.Null(ClosingMessageBoxes(Sub() Assert.True(objCtrl.BootLoaderVersion(bytVersion))))
+            Assert.Equal(3, bytVersion)
+            objCtrl.Disconnect()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ReceiveWithNoLimitThrowsOnReadError()
+        ' Timeout is still -1 (no limit); a silent device or a closed port must end the receive
+        ' with the read's error after its message box, not loop on message boxes.
+        Using objLine As New StandInLine(False)
+            Dim objPort As New clsSerialPort, bytPayload As Byte() = Nothing
+            Assert.IsType(Of InvalidOperationException)(ClosingMessageBoxes(Sub() objPort.ReceivePacket(bytPayload)))
+            objPort.Open(objLine.PortName)
+            Assert.IsType(Of TimeoutException)(ClosingMessageBoxes(Sub() objPort.ReceivePacket(bytPayload)))
+            objPort.Close()
+        End Using
+    End Sub
+
+    ' Runs objStep on a worker thread, closing each message box it shows, and returns what it
+    ' threw. Fails when the step has not ended within 10 s.
+    Private Function ClosingMessageBoxes(ByVal objStep As Action) As Exception
+        Dim objRun As Threading.Tasks.Task(Of Exception) = Threading.Tasks.Task.Run(Function() Record.Exception(objStep))
+        Dim dteLimit As Date = Now.AddSeconds(10)
+        Do Until objRun.Wait(100)
+            Assert.True(Now < dteLimit, "The step did not end.")
+            For Each objBox As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToArray()
+                objBox.Invoke(New MethodInvoker(AddressOf objBox.Close))
+            Next
+        Loop
+        Return objRun.Result
+    End Function
+
     ' Runs CompareFirmware, returns the rows of the window it opened, and closes the window.
     Private Function CompareRows(ByVal strHex As String) As DataGridViewRow()
         Assert.True(Ctrl.CompareFirmware(strHex))
