@@ -18,8 +18,7 @@ namespace Serilog
 
 		public static LoggerConfiguration WithAssemblyName<T>(this LoggerEnrichmentConfiguration enrichmentConfiguration)
 		{
-			Assembly assembly = typeof(T).Assembly;
-			return WithAssemblyName(enrichmentConfiguration, assembly);
+			return WithAssemblyName(enrichmentConfiguration, typeof(T).Assembly);
 		}
 
 		public static LoggerConfiguration WithAssemblyVersion(this LoggerEnrichmentConfiguration enrichmentConfiguration, bool useSemVer = false)
@@ -30,8 +29,7 @@ namespace Serilog
 
 		public static LoggerConfiguration WithAssemblyVersion<T>(this LoggerEnrichmentConfiguration enrichmentConfiguration, bool useSemVer = false)
 		{
-			Assembly assembly = typeof(T).Assembly;
-			return WithAssemblyVersion(enrichmentConfiguration, assembly, useSemVer);
+			return WithAssemblyVersion(enrichmentConfiguration, typeof(T).Assembly, useSemVer);
 		}
 
 		public static LoggerConfiguration WithAssemblyInformationalVersion(this LoggerEnrichmentConfiguration enrichmentConfiguration)
@@ -42,8 +40,7 @@ namespace Serilog
 
 		public static LoggerConfiguration WithAssemblyInformationalVersion<T>(this LoggerEnrichmentConfiguration enrichmentConfiguration)
 		{
-			Assembly assembly = typeof(T).Assembly;
-			return WithAssemblyInformationalVersion(enrichmentConfiguration, assembly);
+			return WithAssemblyInformationalVersion(enrichmentConfiguration, typeof(T).Assembly);
 		}
 
 		private static LoggerConfiguration WithAssemblyName(this LoggerEnrichmentConfiguration configuration, Assembly assembly)
@@ -54,8 +51,8 @@ namespace Serilog
 		private static LoggerConfiguration WithAssemblyVersion(this LoggerEnrichmentConfiguration configuration, Assembly assembly, bool useSemVer)
 		{
 			Version version = assembly.GetName().Version;
-			string text = (useSemVer ? string.Format(StringCache.GetString(-1123688481), version.Major, version.Minor, version.Build) : string.Format(StringCache.GetString(-1123688471), version));
-			return configuration.WithProperty(StringCache.GetString(-1123688499), text, false);
+			string versionText = (useSemVer ? string.Format(StringCache.GetString(-1123688481), version.Major, version.Minor, version.Build) : string.Format(StringCache.GetString(-1123688471), version));
+			return configuration.WithProperty(StringCache.GetString(-1123688499), versionText, false);
 		}
 
 		private static LoggerConfiguration WithAssemblyInformationalVersion(this LoggerEnrichmentConfiguration configuration, Assembly assembly)
