@@ -17,12 +17,12 @@ namespace CyroVio.Logger.SerilogUtil
 		/// The logger holds this switch, so setting LogLevel after Initialize changes the minimum
 		/// level of the live logger without rebuilding it.
 		/// </summary>
-		private static readonly LoggingLevelSwitch _logginLevelSwitch = new LoggingLevelSwitch(LogEventLevel.Information) { MinimumLevel = LogEventLevel.Information };
+		private static readonly LoggingLevelSwitch _loggingLevelSwitch = new LoggingLevelSwitch(LogEventLevel.Information) { MinimumLevel = LogEventLevel.Information };
 
 		public static LogLevel LogLevel
 		{
-			get => (LogLevel)_logginLevelSwitch.MinimumLevel;
-				set => _logginLevelSwitch.MinimumLevel = (LogEventLevel)value; 
+			get => (LogLevel)_loggingLevelSwitch.MinimumLevel;
+				set => _loggingLevelSwitch.MinimumLevel = (LogEventLevel)value; 
 		}
 
 		private static FileInfo _configFile; // Gets set in Initialize()
@@ -59,7 +59,7 @@ namespace CyroVio.Logger.SerilogUtil
 			Log.Logger = new LoggerConfiguration()
 				.ReadFrom.AppSettings(filePath: configFile.FullName)
 				.ReadFrom.AppSettings("ConfigFile", configFile.FullName) // #2 config file
-				.MinimumLevel.ControlledBy(_logginLevelSwitch)
+				.MinimumLevel.ControlledBy(_loggingLevelSwitch)
 				.CreateLogger();
 
 			// Update DateTime of LoggerReinitializeHelper whenever Initialize is called.
@@ -91,7 +91,7 @@ namespace CyroVio.Logger.SerilogUtil
 						"[{ThreadId}][{Worker}] {Message:lj}{NewLine}{Exception}";
 
 			Log.Logger = new LoggerConfiguration()
-				.MinimumLevel.ControlledBy(_logginLevelSwitch)
+				.MinimumLevel.ControlledBy(_loggingLevelSwitch)
 				.WriteTo.Console(restrictedToMinimumLevel: LogEventLevel.Verbose)
 				.WriteTo.Async(a => a.File(
 					path: textFile.FullName,
@@ -123,7 +123,7 @@ namespace CyroVio.Logger.SerilogUtil
 				.Enrich.WithProcessId()
 				.Enrich.WithProcessName()
 				.Enrich.WithThreadId()
-				.Enrich.WithUserName()
+				.Enrich.WithEnvironmentUserName()
 				.CreateLogger();
 
 			if (System.Diagnostics.Debugger.IsAttached)
