@@ -14,7 +14,7 @@ using Xunit;
 
 namespace CyroVio.Logger.SerilogUtil.Tests
 {
-	/// <summary>G2: PZSerilog set up from an appSettings file, logged to through LibLog's ILog.</summary>
+	/// <summary>PZSerilog set up from an appSettings file, logged to through LibLog's ILog.</summary>
 	public class PZSerilogTests : IDisposable
 	{
 		private readonly string _folder = Path.Combine(Path.GetTempPath(), "PZSerilogTests-" + Guid.NewGuid().ToString("N"));
@@ -75,7 +75,7 @@ namespace CyroVio.Logger.SerilogUtil.Tests
 		}
 	}
 
-	/// <summary>G3: the assembly name / version / informational version enrichers (011).</summary>
+	/// <summary>The assembly name / version / informational version enrichers.</summary>
 	public class AssemblyEnricherTests
 	{
 		private sealed class Collector : ILogEventSink
