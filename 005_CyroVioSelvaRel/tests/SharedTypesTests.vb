@@ -9,9 +9,8 @@ Public Class SharedTypesTests
         Return AppDomain.CurrentDomain.DefineDynamicAssembly(New AssemblyName(name), AssemblyBuilderAccess.Run)
     End Function
 
-    ' S1
     <Fact>
-    Public Sub S1_FoldersFollowTheAssemblyIdentity()
+    Public Sub FoldersFollowTheAssemblyIdentity()
         Dim dirs As New ApplicationDirectories(New ConfigurationManagementInfo(NamedAssembly("123123 A ABC")))
         Dim root As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "CyroVio")
         Assert.Equal(Path.Combine(root, "GM 123", "123123 A") & Sep, dirs.GetSpecialDirectory(PZSpecialDirectories.ApplicationConfiguration).FullName)
@@ -21,14 +20,14 @@ Public Class SharedTypesTests
     End Sub
 
     <Fact>
-    Public Sub S1_InstallLocationJoinsProgramFilesAndManufacturerOnce()
+    Public Sub InstallLocationJoinsProgramFilesAndManufacturerOnce()
         Dim dirs As New ApplicationDirectories(New ConfigurationManagementInfo("GM 123", "123456", "ABC", "123456 ABC"))
         Dim programFiles As String = Environment.GetFolderPath(If(Environment.Is64BitOperatingSystem AndAlso Environment.Is64BitProcess, Environment.SpecialFolder.ProgramFiles, Environment.SpecialFolder.ProgramFilesX86))
         Assert.Equal(Path.GetFullPath(Path.Combine(programFiles, "CyroVio", "GM 123", "123456")) & Sep, dirs.GetSpecialDirectory(PZSpecialDirectories.ApplicationInstall).FullName)
     End Sub
 
     <Fact>
-    Public Sub S1_GivenPathsGetASeparatorAndBlanksStayUnset()
+    Public Sub GivenPathsGetASeparatorAndBlanksStayUnset()
         Dim given As String = Path.Combine(Path.GetTempPath(), "cfg")
         Dim dirs As New ApplicationDirectories(Nothing, "", " ", Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing,
                                                given, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, given & Sep)
@@ -42,14 +41,13 @@ Public Class SharedTypesTests
     <Theory>
     <InlineData(PZSpecialDirectories.None)>
     <InlineData(PZSpecialDirectories.ConfigLocation Or PZSpecialDirectories.FirmwareLocation)>
-    Public Sub S1_UnknownAliasIsNotSupported(directoryAlias As PZSpecialDirectories)
+    Public Sub UnknownAliasIsNotSupported(directoryAlias As PZSpecialDirectories)
         Dim dirs As New ApplicationDirectories(New ConfigurationManagementInfo("GM 123", "123456", "ABC", "123456 ABC"))
         Assert.Throws(Of NotSupportedException)(Function() dirs.GetSpecialDirectory(directoryAlias))
     End Sub
 
-    ' S2
     <Fact>
-    Public Sub S2_NomenclatureNameGivesPartGroupAndName()
+    Public Sub NomenclatureNameGivesPartGroupAndName()
         Dim cmi As New ConfigurationManagementInfo(NamedAssembly("123123 A ABC"))
         Assert.Equal("123123 A", cmi.SoftwarePartId)
         Assert.Equal("GM 123", cmi.SoftwareGroupId)
@@ -62,12 +60,12 @@ Public Class SharedTypesTests
     <InlineData("12312 A ABC")>
     <InlineData("123123 a ABC")>
     <InlineData("123123A ABC")>
-    Public Sub S2_NameOutsideNomenclatureThrows(name As String)
+    Public Sub NameOutsideNomenclatureThrows(name As String)
         Assert.Throws(Of SelvaRelException)(Function() New ConfigurationManagementInfo(NamedAssembly(name)))
     End Sub
 
     <Fact>
-    Public Sub S2_AttributeWinsAndBuildDateIsRead()
+    Public Sub AttributeWinsAndBuildDateIsRead()
         Dim cmi As New ConfigurationManagementInfo(GetType(SharedTypesTests).Assembly)
         Assert.Equal("999001 B", cmi.SoftwarePartId)
         Assert.Equal("GM 999", cmi.SoftwareGroupId)
@@ -77,12 +75,12 @@ Public Class SharedTypesTests
     End Sub
 
     <Fact>
-    Public Sub S2_ToStringListsEveryField()
+    Public Sub ToStringListsEveryField()
         Dim cmi As New ConfigurationManagementInfo("GM 801", "801138 B", "Filters", New Version(1, 2, 3, 4), Nothing, "801138 B Filters")
         Assert.Equal("Software Group ID: GM 801, Software Part ID: 801138 B, Software Version: 1.2.3.4, Software Date: , Software Name: Filters, Assembly Name: 801138 B Filters", cmi.ToString())
     End Sub
 
-    ' S3 (ReturnState values as numbers: Passed 1, Errored 2, Stopped 4, Complete 8, Failed 16, Incomplete 32)
+    ' ReturnState values as numbers: Passed 1, Errored 2, Stopped 4, Complete 8, Failed 16, Incomplete 32.
     <Theory>
     <InlineData(1, TestStates.Pass, TestStatus.Pass)>
     <InlineData(16, TestStates.Fail, TestStatus.Fail)>
@@ -93,14 +91,13 @@ Public Class SharedTypesTests
     <InlineData(4, TestStates.Invalid, TestStatus.Stopped)>
     <InlineData(32, TestStates.Invalid, TestStatus.Stopped)>
     <InlineData(0, TestStates.Invalid, TestStatus.Errored)>
-    Public Sub S3_ReturnStateMapsToTestStateAndStatus(value As Integer, state As TestStates, status As TestStatus)
+    Public Sub ReturnStateMapsToTestStateAndStatus(value As Integer, state As TestStates, status As TestStatus)
         Assert.Equal(state, ReturnStateExtensions.GetTestState(CType(value, ReturnState)))
         Assert.Equal(status, ReturnStateExtensions.GetTestStatus(CType(value, ReturnState)))
         Assert.NotEqual(ReturnStateExtensions.DidComplete(CType(value, ReturnState)), ReturnStateExtensions.DidNotComplete(CType(value, ReturnState)))
         Assert.Equal(value > 0, ReturnStateExtensions.DidStart(CType(value, ReturnState)))
     End Sub
 
-    ' S4
     <Theory>
     <InlineData(RegexConstants.RegexDecimal, "-1.5", True)>
     <InlineData(RegexConstants.RegexDecimal, ".5", True)>
@@ -121,25 +118,24 @@ Public Class SharedTypesTests
     <InlineData(RegexConstants.RegexMonthDayYear, "13/2/2020", False)>
     <InlineData(RegexConstants.RegexValidNameForVariable, "Band_1", True)>
     <InlineData(RegexConstants.RegexValidNameForVariable, "1Band", False)>
-    Public Sub S4_PatternsAcceptOnlyTheirValues(pattern As String, value As String, expected As Boolean)
+    Public Sub PatternsAcceptOnlyTheirValues(pattern As String, value As String, expected As Boolean)
         Assert.Equal(expected, Regex.IsMatch(value, pattern))
     End Sub
 
     <Fact>
-    Public Sub S4_HexPatternHasExactlyTheGivenNibbles()
+    Public Sub HexPatternHasExactlyTheGivenNibbles()
         Dim pattern As String = RegexConstants.RegexHexNumberMethod(4)
         Assert.True(Regex.IsMatch("&H1a2F", pattern))
         Assert.False(Regex.IsMatch("0x1A2", pattern))
         Assert.False(Regex.IsMatch("0x1A2F0", pattern))
     End Sub
 
-    ' S5
     <Theory>
     <InlineData("maxValue", False, "max Value")>
     <InlineData("maxValue", True, "Max Value")>
     <InlineData("XMLParser", True, "XML Parser")>
     <InlineData("TuneBandFilter", False, "Tune Band Filter")>
-    Public Sub S5_DefaultFriendlyNameSplitsWords(name As String, isTitle As Boolean, expected As String)
+    Public Sub DefaultFriendlyNameSplitsWords(name As String, isTitle As Boolean, expected As String)
         Assert.Equal(expected, FriendlyNameAttribute.DefaultFriendlyName(name, isTitle))
     End Sub
 
@@ -147,12 +143,12 @@ Public Class SharedTypesTests
     <InlineData(Nothing)>
     <InlineData("")>
     <InlineData("  ")>
-    Public Sub S5_BlankNameThrows(name As String)
+    Public Sub BlankNameThrows(name As String)
         Assert.Throws(Of ArgumentException)(Function() FriendlyNameAttribute.DefaultFriendlyName(name, True))
     End Sub
 
     <Fact>
-    Public Sub S5_EqualityComparesTheName()
+    Public Sub EqualityComparesTheName()
         Dim pass As New FriendlyNameAttribute("Pass")
         Assert.True(pass = CType("Pass", FriendlyNameAttribute))
         Assert.True(pass <> New FriendlyNameAttribute("Fail"))
@@ -161,9 +157,8 @@ Public Class SharedTypesTests
         Assert.True(pass.Equals(CObj(New FriendlyNameAttribute("Pass"))))
     End Sub
 
-    ' S6
     <Fact>
-    Public Sub S6_CaseExceptionsNameTheCase()
+    Public Sub CaseExceptionsNameTheCase()
         Assert.Equal("The enum type 'Date' is not implemented", New NotImplementedCaseException(ColumnDataType.Date).Message)
         Assert.Equal("The ColumnDataType enum '7' is not implemented", New NotImplementedCaseException(GetType(ColumnDataType), 7).Message)
         Assert.Equal("The value '1.5' is not implemented by the value of parameter 'gain'", New NotImplementedCaseException("gain", 1.5).Message)
@@ -173,7 +168,7 @@ Public Class SharedTypesTests
     End Sub
 
     <Fact>
-    Public Sub S6_SelvaRelExceptionSurvivesSerialization()
+    Public Sub SelvaRelExceptionSurvivesSerialization()
         Dim formatter As New Runtime.Serialization.Formatters.Binary.BinaryFormatter()
         Using stream As New MemoryStream()
             formatter.Serialize(stream, New SelvaRelException("bad", New InvalidOperationException("inner")))
@@ -185,7 +180,6 @@ Public Class SharedTypesTests
         Assert.Throws(Of ArgumentNullException)(Sub() Call New SelvaRelException().GetObjectData(Nothing, Nothing))
     End Sub
 
-    ' S7
     <Theory>
     <InlineData(ColumnDataType.None, "")>
     <InlineData(ColumnDataType.Numeric, "Numeric")>
@@ -194,7 +188,7 @@ Public Class SharedTypesTests
     <InlineData(ColumnDataType.Boolean, "Boolean")>
     <InlineData(ColumnDataType.PassFail, "PassFail")>
     <InlineData(6, "")>
-    Public Sub S7_DataTypeHelpersReportOneType(dataType As ColumnDataType, expected As String)
+    Public Sub DataTypeHelpersReportOneType(dataType As ColumnDataType, expected As String)
         Dim found As String = String.Concat(
             If(ColumnDataTypeExtensions.IsNumeric(dataType), "Numeric", ""), If(ColumnDataTypeExtensions.IsString(dataType), "String", ""),
             If(ColumnDataTypeExtensions.IsDate(dataType), "Date", ""), If(ColumnDataTypeExtensions.IsBoolean(dataType), "Boolean", ""),
@@ -202,14 +196,14 @@ Public Class SharedTypesTests
         Assert.Equal(expected, found)
     End Sub
 
-    ' Numbers as the merged enum keeps them: Report 1, Table 2, Both = All = 3.
+    ' Numbers as the enum keeps them: Report 1, Table 2, Both = All = 3.
     <Theory>
     <InlineData(0, False, False, True)>
     <InlineData(1, True, False, False)>
     <InlineData(2, False, True, False)>
     <InlineData(3, True, True, False)>
     <InlineData(4, False, False, False)>
-    Public Sub S7_VisibilityHelpers(value As Integer, inReport As Boolean, inTable As Boolean, invisible As Boolean)
+    Public Sub VisibilityHelpers(value As Integer, inReport As Boolean, inTable As Boolean, invisible As Boolean)
         Dim visibility As ColumnVisibility = CType(value, ColumnVisibility)
         Assert.Equal(inReport, ColumnVisibilityExtensions.IsVisibleInReport(visibility))
         Assert.Equal(inTable, ColumnVisibilityExtensions.IsVisibleInTable(visibility))
@@ -217,7 +211,7 @@ Public Class SharedTypesTests
     End Sub
 
     <Fact>
-    Public Sub MergedVisibilityAllIsTableAndReport()
+    Public Sub VisibilityAllIsTableAndReport()
         Assert.Equal(3, CInt(ColumnVisibility.All))
         Assert.Equal(ColumnVisibility.Both, ColumnVisibility.All)
     End Sub
