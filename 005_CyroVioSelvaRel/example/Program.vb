@@ -1,9 +1,9 @@
 ''' <summary>
-''' Calls the shared types (S1..S7) the way a caller does and prints what they give.
+''' Calls the shared types the way a caller does and prints what they give.
 ''' </summary>
 Module Program
     Sub Main()
-        ' S2: an assembly named after the nomenclature "123123 A ABC", built in memory.
+        ' An assembly named after the nomenclature "123123 A ABC", built in memory.
         Dim named As Assembly = AppDomain.CurrentDomain.DefineDynamicAssembly(New AssemblyName("123123 A ABC"), AssemblyBuilderAccess.Run)
         Dim cmi As New ConfigurationManagementInfo(named)
         Console.WriteLine("S2 from assembly: " & cmi.ToString())
@@ -15,19 +15,19 @@ Module Program
             Console.WriteLine("S2 badly named:   " & ex.Message)
         End Try
 
-        ' S1: the folders laid out for that assembly.
+        ' The folders laid out for that assembly.
         Dim dirs As New ApplicationDirectories(cmi)
         For Each directoryAlias As PZSpecialDirectories In {PZSpecialDirectories.ManufacturerRoot, PZSpecialDirectories.MachineConfiguration, PZSpecialDirectories.ProductConfiguration, PZSpecialDirectories.ApplicationStorage, PZSpecialDirectories.ApplicationConfiguration, PZSpecialDirectories.RemoteMirrorRoot, PZSpecialDirectories.ApplicationInstall, PZSpecialDirectories.UserSpecificRoot, PZSpecialDirectories.UserSpecificApplicationConfiguration, PZSpecialDirectories.ConfigLocation}
             Dim folder As IO.DirectoryInfo = dirs.GetSpecialDirectory(directoryAlias)
             Console.WriteLine($"S1 {directoryAlias,-38} {If(folder Is Nothing, "(not set)", folder.FullName)}")
         Next
 
-        ' S3: reading ReturnState values.
+        ' Reading ReturnState values.
         For Each state As ReturnState In {ReturnState.NotRun, ReturnState.Passed, ReturnState.Failed, ReturnState.Errored, ReturnState.Stopped}
             Console.WriteLine($"S3 {state,-16} DidPass={ReturnStateExtensions.DidPass(state)} DidFail={ReturnStateExtensions.DidFail(state)} DidComplete={ReturnStateExtensions.DidComplete(state)} DidStop={ReturnStateExtensions.DidStop(state)} TestState={ReturnStateExtensions.GetTestState(state)} TestStatus={ReturnStateExtensions.GetTestStatus(state)}")
         Next
 
-        ' S4: validation patterns.
+        ' Validation patterns.
         For Each check As String() In {New String() {"RegexDecimal", RegexConstants.RegexDecimal, "-1.5"}, New String() {"RegexDecimal", RegexConstants.RegexDecimal, "1a5"},
                                        New String() {"RegexHexNumberMethod(4)", RegexConstants.RegexHexNumberMethod(4), "0x1A2F"}, New String() {"RegexMonthDayYear", RegexConstants.RegexMonthDayYear, "12/31/2024"},
                                        New String() {"RegexDateTime", RegexConstants.RegexDateTime, "1/2/2020 13:45:00"}, New String() {"RegexStandardOnlyDateTime", RegexConstants.RegexStandardOnlyDateTime, "1/2/2020 1:45:00 PM"},
@@ -35,20 +35,20 @@ Module Program
             Console.WriteLine($"S4 {check(0),-26} ""{check(2)}"" matches: {Regex.IsMatch(check(2), check(1))}")
         Next
 
-        ' S5: display names.
+        ' Display names.
         Console.WriteLine($"S5 DefaultFriendlyName(""maxValue"", False) = ""{FriendlyNameAttribute.DefaultFriendlyName("maxValue", False)}""")
         Console.WriteLine($"S5 DefaultFriendlyName(""maxValue"", True)  = ""{FriendlyNameAttribute.DefaultFriendlyName("maxValue", True)}""")
         Console.WriteLine($"S5 DefaultFriendlyName(""XMLParser"", True) = ""{FriendlyNameAttribute.DefaultFriendlyName("XMLParser", True)}""")
         Console.WriteLine($"S5 New FriendlyNameAttribute(""Pass"") = ""Pass"": {New FriendlyNameAttribute("Pass") = CType("Pass", FriendlyNameAttribute)}")
 
-        ' S6: the "unhandled case" exceptions' messages.
+        ' The "unhandled case" exceptions' messages.
         Console.WriteLine("S6 " & New NotImplementedCaseException(ColumnDataType.Date).Message)
         Console.WriteLine("S6 " & New NotImplementedCaseException(GetType(ColumnDataType), 7).Message)
         Console.WriteLine("S6 " & New NotSupportedCaseException(CType(7, ColumnDataType)).Message)
         Console.WriteLine("S6 " & New NotSupportedCaseException("gain", 1.5).Message)
         Console.WriteLine("S6 " & New SelvaRelException("Given information is not valid").Message)
 
-        ' S7: column helpers.
+        ' Column helpers.
         For Each dataType As ColumnDataType In [Enum].GetValues(GetType(ColumnDataType))
             Console.WriteLine($"S7 {dataType,-9} IsNumeric={ColumnDataTypeExtensions.IsNumeric(dataType)} IsString={ColumnDataTypeExtensions.IsString(dataType)} IsDate={ColumnDataTypeExtensions.IsDate(dataType)} IsBoolean={ColumnDataTypeExtensions.IsBoolean(dataType)} IsPassFail={ColumnDataTypeExtensions.IsPassFail(dataType)}")
         Next
