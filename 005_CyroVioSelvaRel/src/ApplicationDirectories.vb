@@ -55,26 +55,26 @@ Public Class ApplicationDirectories
         ' process on 64-bit Windows gets ProgramFilesX86.
         Dim myUserSpecificRoot As String = Environment.GetFolderPath(If(Environment.Is64BitOperatingSystem AndAlso Environment.Is64BitProcess, Environment.SpecialFolder.ProgramFiles, Environment.SpecialFolder.ProgramFilesX86))
 
-        _manufacturerRoot = CreateNonTerminatedDirectoryInfo(allUsersLocation)
+        _manufacturerRoot = CreateTerminatedDirectoryInfo(allUsersLocation)
         ' Same path as ManufacturerRoot, but a separate DirectoryInfo instance.
-        _globalConfiguration = CreateNonTerminatedDirectoryInfo(allUsersLocation)
-        _machineConfiguration = CreateNonTerminatedDirectoryInfo(Path.Combine(allUsersLocation, "Settings"))
-        _productConfiguration = CreateNonTerminatedDirectoryInfo(Path.Combine(allUsersLocation, softwareGroupIdPath))
+        _globalConfiguration = CreateTerminatedDirectoryInfo(allUsersLocation)
+        _machineConfiguration = CreateTerminatedDirectoryInfo(Path.Combine(allUsersLocation, "Settings"))
+        _productConfiguration = CreateTerminatedDirectoryInfo(Path.Combine(allUsersLocation, softwareGroupIdPath))
         ' Must run after _productConfiguration is assigned: the ProductConfiguration getter reads
         ' that field, and FullName would throw on Nothing. InstallerStorage therefore names the
         ' same folder as ProductConfiguration.
-        _installerStorage = CreateNonTerminatedDirectoryInfo(ProductConfiguration.FullName)
-        _applicationStorage = CreateNonTerminatedDirectoryInfo(Path.Combine(allUsersLocation, configurationManagementInfo.AssemblyName))
+        _installerStorage = CreateTerminatedDirectoryInfo(ProductConfiguration.FullName)
+        _applicationStorage = CreateTerminatedDirectoryInfo(Path.Combine(allUsersLocation, configurationManagementInfo.AssemblyName))
         ' Also depends on _productConfiguration being set. Example: group "G" and part "P" give
         ' <CommonApplicationData>\<manufacturer>\G\P\.
-        _applicationConfiguration = CreateNonTerminatedDirectoryInfo(Path.Combine(ProductConfiguration.FullName, configurationManagementInfo.SoftwarePartId))
-        _remoteMirrorRoot = CreateNonTerminatedDirectoryInfo(Path.Combine(allUsersLocation, "RemoteMirror"))
-        _applicationInstallLocation = CreateNonTerminatedDirectoryInfo(Path.Combine(myUserSpecificRoot, ManufacturerInfo.ManufacturerName, softwareGroupIdPath, configurationManagementInfo.SoftwarePartId))
-        _userSpecificRoot = CreateNonTerminatedDirectoryInfo(currentMachineUserAppData)
-        _userSpecificMachineConfiguration = CreateNonTerminatedDirectoryInfo(Path.Combine(currentMachineUserAppData, "Settings"))
-        _userSpecificProductConfiguration = CreateNonTerminatedDirectoryInfo(Path.Combine(currentMachineUserAppData, softwareGroupIdPath))
-        _userSpecificApplicationStorage = CreateNonTerminatedDirectoryInfo(Path.Combine(currentMachineUserAppData, configurationManagementInfo.AssemblyName))
-        _userSpecificApplicationConfiguration = CreateNonTerminatedDirectoryInfo(Path.Combine(currentMachineUserAppData, configurationManagementInfo.SoftwareGroupId, configurationManagementInfo.SoftwarePartId))
+        _applicationConfiguration = CreateTerminatedDirectoryInfo(Path.Combine(ProductConfiguration.FullName, configurationManagementInfo.SoftwarePartId))
+        _remoteMirrorRoot = CreateTerminatedDirectoryInfo(Path.Combine(allUsersLocation, "RemoteMirror"))
+        _applicationInstallLocation = CreateTerminatedDirectoryInfo(Path.Combine(myUserSpecificRoot, ManufacturerInfo.ManufacturerName, softwareGroupIdPath, configurationManagementInfo.SoftwarePartId))
+        _userSpecificRoot = CreateTerminatedDirectoryInfo(currentMachineUserAppData)
+        _userSpecificMachineConfiguration = CreateTerminatedDirectoryInfo(Path.Combine(currentMachineUserAppData, "Settings"))
+        _userSpecificProductConfiguration = CreateTerminatedDirectoryInfo(Path.Combine(currentMachineUserAppData, softwareGroupIdPath))
+        _userSpecificApplicationStorage = CreateTerminatedDirectoryInfo(Path.Combine(currentMachineUserAppData, configurationManagementInfo.AssemblyName))
+        _userSpecificApplicationConfiguration = CreateTerminatedDirectoryInfo(Path.Combine(currentMachineUserAppData, configurationManagementInfo.SoftwareGroupId, configurationManagementInfo.SoftwarePartId))
     End Sub
 
 
@@ -86,31 +86,31 @@ Public Class ApplicationDirectories
     Public Sub New(ByVal manufacturerRoot As String, ByVal globalConfiguration As String, ByVal machineConfiguration As String, ByVal productConfiguration As String, ByVal installerStorage As String, ByVal applicationStorage As String, ByVal applicationConfiguration As String, ByVal remoteMirrorRoot As String, ByVal applicationInstallLocation As String,
            ByVal userSpecificRoot As String, ByVal userSpecificMachineConfiguration As String, ByVal userSpecificProductConfiguration As String, ByVal userSpecificApplicationStorage As String, ByVal userSpecificApplicationConfiguration As String, ByVal configLocation As String, ByVal releasedConfigLocation As String, ByVal unreleasedConfigLocation As String,
            ByVal firmwareLocation As String, ByVal unreleasedFirmwareLocation As String, ByVal productDataLocation As String, ByVal productDataOldLocation As String, ByVal supportDataLocation As String, ByVal calDataLocation As String, ByVal calConfigLocation As String)
-        _manufacturerRoot = CreateNonTerminatedDirectoryInfo(manufacturerRoot)
-        _globalConfiguration = CreateNonTerminatedDirectoryInfo(globalConfiguration)
-        _machineConfiguration = CreateNonTerminatedDirectoryInfo(machineConfiguration)
-        _productConfiguration = CreateNonTerminatedDirectoryInfo(productConfiguration)
-        _installerStorage = CreateNonTerminatedDirectoryInfo(installerStorage)
-        _applicationStorage = CreateNonTerminatedDirectoryInfo(applicationStorage)
-        _applicationConfiguration = CreateNonTerminatedDirectoryInfo(applicationConfiguration)
-        _remoteMirrorRoot = CreateNonTerminatedDirectoryInfo(remoteMirrorRoot)
-        _applicationInstallLocation = CreateNonTerminatedDirectoryInfo(applicationInstallLocation)
-        _userSpecificRoot = CreateNonTerminatedDirectoryInfo(userSpecificRoot)
-        _userSpecificMachineConfiguration = CreateNonTerminatedDirectoryInfo(userSpecificMachineConfiguration)
-        _userSpecificProductConfiguration = CreateNonTerminatedDirectoryInfo(userSpecificProductConfiguration)
-        _userSpecificApplicationStorage = CreateNonTerminatedDirectoryInfo(userSpecificApplicationStorage)
-        _userSpecificApplicationConfiguration = CreateNonTerminatedDirectoryInfo(userSpecificApplicationConfiguration)
+        _manufacturerRoot = CreateTerminatedDirectoryInfo(manufacturerRoot)
+        _globalConfiguration = CreateTerminatedDirectoryInfo(globalConfiguration)
+        _machineConfiguration = CreateTerminatedDirectoryInfo(machineConfiguration)
+        _productConfiguration = CreateTerminatedDirectoryInfo(productConfiguration)
+        _installerStorage = CreateTerminatedDirectoryInfo(installerStorage)
+        _applicationStorage = CreateTerminatedDirectoryInfo(applicationStorage)
+        _applicationConfiguration = CreateTerminatedDirectoryInfo(applicationConfiguration)
+        _remoteMirrorRoot = CreateTerminatedDirectoryInfo(remoteMirrorRoot)
+        _applicationInstallLocation = CreateTerminatedDirectoryInfo(applicationInstallLocation)
+        _userSpecificRoot = CreateTerminatedDirectoryInfo(userSpecificRoot)
+        _userSpecificMachineConfiguration = CreateTerminatedDirectoryInfo(userSpecificMachineConfiguration)
+        _userSpecificProductConfiguration = CreateTerminatedDirectoryInfo(userSpecificProductConfiguration)
+        _userSpecificApplicationStorage = CreateTerminatedDirectoryInfo(userSpecificApplicationStorage)
+        _userSpecificApplicationConfiguration = CreateTerminatedDirectoryInfo(userSpecificApplicationConfiguration)
         ' Assigned through the Friend setters, which keep the already-terminated instance
         ' unchanged.
-        Me.ConfigLocation = CreateNonTerminatedDirectoryInfo(configLocation)
-        Me.ReleasedConfigLocation = CreateNonTerminatedDirectoryInfo(releasedConfigLocation)
-        Me.UnreleasedConfigLocation = CreateNonTerminatedDirectoryInfo(unreleasedConfigLocation)
-        Me.FirmwareLocation = CreateNonTerminatedDirectoryInfo(firmwareLocation)
-        Me.UnreleasedFirmwareLocation = CreateNonTerminatedDirectoryInfo(unreleasedFirmwareLocation)
-        Me.ProductDataLocation = CreateNonTerminatedDirectoryInfo(productDataLocation)
-        Me.ProductDataOldLocation = CreateNonTerminatedDirectoryInfo(productDataOldLocation)
-        Me.CalDataLocation = CreateNonTerminatedDirectoryInfo(calDataLocation)
-        Me.CalConfigLocation = CreateNonTerminatedDirectoryInfo(calConfigLocation)
+        Me.ConfigLocation = CreateTerminatedDirectoryInfo(configLocation)
+        Me.ReleasedConfigLocation = CreateTerminatedDirectoryInfo(releasedConfigLocation)
+        Me.UnreleasedConfigLocation = CreateTerminatedDirectoryInfo(unreleasedConfigLocation)
+        Me.FirmwareLocation = CreateTerminatedDirectoryInfo(firmwareLocation)
+        Me.UnreleasedFirmwareLocation = CreateTerminatedDirectoryInfo(unreleasedFirmwareLocation)
+        Me.ProductDataLocation = CreateTerminatedDirectoryInfo(productDataLocation)
+        Me.ProductDataOldLocation = CreateTerminatedDirectoryInfo(productDataOldLocation)
+        Me.CalDataLocation = CreateTerminatedDirectoryInfo(calDataLocation)
+        Me.CalConfigLocation = CreateTerminatedDirectoryInfo(calConfigLocation)
     End Sub
 
 
@@ -188,7 +188,7 @@ Public Class ApplicationDirectories
             Return _userSpecificRoot
         End Get
         Private Set(ByVal value As DirectoryInfo)
-            _userSpecificRoot = CreateNonTerminatedDirectoryInfo(value)
+            _userSpecificRoot = CreateTerminatedDirectoryInfo(value)
         End Set
     End Property
 
@@ -228,7 +228,7 @@ Public Class ApplicationDirectories
         Friend Set(ByVal value As DirectoryInfo)
             ' Keeps the given instance when its FullName already ends in a separator, otherwise
             ' stores a new instance for the terminated path; Nothing clears the location.
-            _configLocation = CreateNonTerminatedDirectoryInfo(value)
+            _configLocation = CreateTerminatedDirectoryInfo(value)
         End Set
     End Property
 
@@ -238,7 +238,7 @@ Public Class ApplicationDirectories
             Return _releasedConfigLocation
         End Get
         Friend Set(ByVal value As DirectoryInfo)
-            _releasedConfigLocation = CreateNonTerminatedDirectoryInfo(value)
+            _releasedConfigLocation = CreateTerminatedDirectoryInfo(value)
         End Set
     End Property
 
@@ -248,7 +248,7 @@ Public Class ApplicationDirectories
             Return _unreleasedConfigLocation
         End Get
         Friend Set(ByVal value As DirectoryInfo)
-            _unreleasedConfigLocation = CreateNonTerminatedDirectoryInfo(value)
+            _unreleasedConfigLocation = CreateTerminatedDirectoryInfo(value)
         End Set
     End Property
 
@@ -258,7 +258,7 @@ Public Class ApplicationDirectories
             Return _firmwareLocation
         End Get
         Friend Set(ByVal value As DirectoryInfo)
-            _firmwareLocation = CreateNonTerminatedDirectoryInfo(value)
+            _firmwareLocation = CreateTerminatedDirectoryInfo(value)
         End Set
     End Property
 
@@ -268,7 +268,7 @@ Public Class ApplicationDirectories
             Return _unreleasedFirmwareLocation
         End Get
         Friend Set(ByVal value As DirectoryInfo)
-            _unreleasedFirmwareLocation = CreateNonTerminatedDirectoryInfo(value)
+            _unreleasedFirmwareLocation = CreateTerminatedDirectoryInfo(value)
         End Set
     End Property
 
@@ -278,7 +278,7 @@ Public Class ApplicationDirectories
             Return _productDataLocation
         End Get
         Friend Set(ByVal value As DirectoryInfo)
-            _productDataLocation = CreateNonTerminatedDirectoryInfo(value)
+            _productDataLocation = CreateTerminatedDirectoryInfo(value)
         End Set
     End Property
 
@@ -288,7 +288,7 @@ Public Class ApplicationDirectories
             Return _productDataOldLocation
         End Get
         Friend Set(ByVal value As DirectoryInfo)
-            _productDataOldLocation = CreateNonTerminatedDirectoryInfo(value)
+            _productDataOldLocation = CreateTerminatedDirectoryInfo(value)
         End Set
     End Property
 
@@ -298,7 +298,7 @@ Public Class ApplicationDirectories
             Return _calDataLocation
         End Get
         Friend Set(ByVal value As DirectoryInfo)
-            _calDataLocation = CreateNonTerminatedDirectoryInfo(value)
+            _calDataLocation = CreateTerminatedDirectoryInfo(value)
         End Set
     End Property
 
@@ -308,7 +308,7 @@ Public Class ApplicationDirectories
             Return _calConfigLocation
         End Get
         Friend Set(ByVal value As DirectoryInfo)
-            _calConfigLocation = CreateNonTerminatedDirectoryInfo(value)
+            _calConfigLocation = CreateTerminatedDirectoryInfo(value)
         End Set
     End Property
 
@@ -316,18 +316,18 @@ Public Class ApplicationDirectories
     ''' Returns a DirectoryInfo whose FullName ends in a directory separator. Nothing in gives
     ''' Nothing out.
     ''' </summary>
-    Private Function CreateNonTerminatedDirectoryInfo(ByVal directory As DirectoryInfo) As DirectoryInfo
+    Private Function CreateTerminatedDirectoryInfo(ByVal directory As DirectoryInfo) As DirectoryInfo
         If directory Is Nothing Then Return Nothing
         ' FullName of an existing DirectoryInfo is never empty, so Last() cannot fail here.
         Dim lastChar As Char = directory.FullName().Last()
         If lastChar = Path.DirectorySeparatorChar OrElse lastChar = Path.AltDirectorySeparatorChar Then
             Return directory
         Else
-            Return CreateNonTerminatedDirectoryInfo(directory.FullName())
+            Return CreateTerminatedDirectoryInfo(directory.FullName())
         End If
     End Function
 
-    Private Function CreateNonTerminatedDirectoryInfo(ByVal directory As String) As DirectoryInfo
+    Private Function CreateTerminatedDirectoryInfo(ByVal directory As String) As DirectoryInfo
         ' Nothing, empty and whitespace-only input all map to Nothing rather than throwing, which
         ' lets unset locations be passed as blank strings.
         If String.IsNullOrWhiteSpace(directory) Then Return Nothing
