@@ -53,7 +53,7 @@ Public Class ApplicationDirectories
         Dim currentMachineUserAppData As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), ManufacturerInfo.ManufacturerName)
         ' ProgramFiles is chosen only when both the OS and the process are 64-bit; a 32-bit
         ' process on 64-bit Windows gets ProgramFilesX86.
-        Dim myUserSpecificRoot As String = Environment.GetFolderPath(If(Environment.Is64BitOperatingSystem AndAlso Environment.Is64BitProcess, Environment.SpecialFolder.ProgramFiles, Environment.SpecialFolder.ProgramFilesX86))
+        Dim programFilesRoot As String = Environment.GetFolderPath(If(Environment.Is64BitOperatingSystem AndAlso Environment.Is64BitProcess, Environment.SpecialFolder.ProgramFiles, Environment.SpecialFolder.ProgramFilesX86))
 
         _manufacturerRoot = CreateTerminatedDirectoryInfo(allUsersLocation)
         ' Same path as ManufacturerRoot, but a separate DirectoryInfo instance.
@@ -69,7 +69,7 @@ Public Class ApplicationDirectories
         ' <CommonApplicationData>\<manufacturer>\G\P\.
         _applicationConfiguration = CreateTerminatedDirectoryInfo(Path.Combine(ProductConfiguration.FullName, configurationManagementInfo.SoftwarePartId))
         _remoteMirrorRoot = CreateTerminatedDirectoryInfo(Path.Combine(allUsersLocation, "RemoteMirror"))
-        _applicationInstallLocation = CreateTerminatedDirectoryInfo(Path.Combine(myUserSpecificRoot, ManufacturerInfo.ManufacturerName, softwareGroupIdPath, configurationManagementInfo.SoftwarePartId))
+        _applicationInstallLocation = CreateTerminatedDirectoryInfo(Path.Combine(programFilesRoot, ManufacturerInfo.ManufacturerName, softwareGroupIdPath, configurationManagementInfo.SoftwarePartId))
         _userSpecificRoot = CreateTerminatedDirectoryInfo(currentMachineUserAppData)
         _userSpecificMachineConfiguration = CreateTerminatedDirectoryInfo(Path.Combine(currentMachineUserAppData, "Settings"))
         _userSpecificProductConfiguration = CreateTerminatedDirectoryInfo(Path.Combine(currentMachineUserAppData, softwareGroupIdPath))
