@@ -46,16 +46,16 @@ Public Class ConfigurationManagementInfo
         m_softwareVersion = assembly.GetName.Version
         ' A read failure leaves the date Nothing. A date outside the accepted range throws
         ' InvalidOperationException out of this constructor.
-        m_SoftwareDate = GetSoftwareDate(assembly)
+        m_softwareDate = GetSoftwareDate(assembly)
         ' Only attributes declared on this assembly itself are read. When one is present, the
         ' name is never parsed.
-        Dim cmiais As ConfigurationManagementInfoAssemblyAttribute() = CType(assembly.GetCustomAttributes(GetType(ConfigurationManagementInfoAssemblyAttribute), False), ConfigurationManagementInfoAssemblyAttribute())
+        Dim identityAttributes As ConfigurationManagementInfoAssemblyAttribute() = CType(assembly.GetCustomAttributes(GetType(ConfigurationManagementInfoAssemblyAttribute), False), ConfigurationManagementInfoAssemblyAttribute())
 
-        If cmiais.Length > 0 Then
-            m_softwareGroupId = cmiais(0).SoftwareGroupId
-            m_softwarePartId = cmiais(0).SoftwarePartId
-            m_softwareName = cmiais(0).SoftwareName
-            m_assemblyName = cmiais(0).AssemblyName
+        If identityAttributes.Length > 0 Then
+            m_softwareGroupId = identityAttributes(0).SoftwareGroupId
+            m_softwarePartId = identityAttributes(0).SoftwarePartId
+            m_softwareName = identityAttributes(0).SoftwareName
+            m_assemblyName = identityAttributes(0).AssemblyName
         Else
             Dim m As Match = AssemblyNameRegex.Match(assemblyName)
 
