@@ -156,36 +156,36 @@ Public Class ConfigurationManagementInfo
         Const peOffset As Integer = 60
         Const linkerTimestampOffset As Integer = 8
 
-        Dim ms As FileStream
+        Dim stream As FileStream
         Dim softwareDate As Date
 
         Try
-            Dim b As Byte() = New Byte(3) {}
+            Dim buffer As Byte() = New Byte(3) {}
             Dim file As String = assembly.Location
             ' An empty Location or an unreadable file raises an exception, which the outer
             ' Catch turns into Nothing.
-            ms = New FileStream(file, FileMode.Open, FileAccess.Read)
+            stream = New FileStream(file, FileMode.Open, FileAccess.Read)
 
             Try
-                ms.Position = peOffset
-                ms.Read(b, 0, 4)
-                ms.Position = BitConverter.ToUInt32(b, 0)
-                ms.Position += linkerTimestampOffset
-                ms.Read(b, 0, 4)
+                stream.Position = peOffset
+                stream.Read(buffer, 0, 4)
+                stream.Position = BitConverter.ToUInt32(buffer, 0)
+                stream.Position += linkerTimestampOffset
+                stream.Read(buffer, 0, 4)
             Finally
                 ' The file is closed before conversion, so the handle is released even when a
                 ' read throws.
-                ms.Dispose()
+                stream.Dispose()
             End Try
 
             'See Microsoft KB 171090 for what these lines of code are doing.  There may
             'be a simpler way and confirming that the mod date is more than adequate.
-            Dim dw As Integer = BitConverter.ToInt32(b, 0)
+            Dim secondsSinceEpoch As Integer = BitConverter.ToInt32(buffer, 0)
 
             ' The stamp counts seconds since the Unix epoch, at 10,000,000 ticks per second,
             ' so 86400 is one day past it before local conversion. The L suffix keeps the
             ' multiply in Long, because Integer would overflow for stamps above 214.
-            softwareDate = TimeZone.CurrentTimeZone.ToLocalTime(New DateTime(1970, 1, 1) + New TimeSpan(dw * 10000000L))
+            softwareDate = TimeZone.CurrentTimeZone.ToLocalTime(New DateTime(1970, 1, 1) + New TimeSpan(secondsSinceEpoch * 10000000L))
         Catch
             ' Any failure while opening or reading the file yields Nothing instead of an
             ' exception.
