@@ -183,9 +183,9 @@ Public Class ConfigurationManagementInfo
             Dim secondsSinceEpoch As Integer = BitConverter.ToInt32(buffer, 0)
 
             ' The stamp counts seconds since the Unix epoch, at 10,000,000 ticks per second,
-            ' so 86400 is one day past it before local conversion. The L suffix keeps the
+            ' so 86400 is one day past it before local conversion. TicksPerSecond, a Long, keeps the
             ' multiply in Long, because Integer would overflow for stamps above 214.
-            softwareDate = TimeZone.CurrentTimeZone.ToLocalTime(New DateTime(1970, 1, 1) + New TimeSpan(secondsSinceEpoch * 10000000L))
+            softwareDate = TimeZone.CurrentTimeZone.ToLocalTime(New DateTime(1970, 1, 1) + New TimeSpan(secondsSinceEpoch * TimeSpan.TicksPerSecond))
         Catch
             ' Any failure while opening or reading the file yields Nothing instead of an
             ' exception.
