@@ -198,7 +198,7 @@ Public Class ConfigurationManagementInfo
         If softwareDate < CType(#04/06/2022#, DateTime) OrElse softwareDate > DateTime.Now Then
             Throw New InvalidOperationException("File corruption is possible occured")
         End If
-        GetSoftwareDate = CType(softwareDate, DateTime?)
+        GetSoftwareDate = softwareDate
     End Function
 
     Public Overrides Function ToString() As String
