@@ -27,16 +27,16 @@ Public Class FriendlyNameAttribute : Inherits Attribute
             Throw New ArgumentException($"Value cannot be null, empty, or whitespace characters", NameOf(name))
         End If
 
-        Dim myRegex As New Regex("(?<!^)(?=[A-Z][a-z])|(?<=[a-z])(?=[A-Z])")
-        Dim myRegex3 As New Regex("(?<!^)(?=[A-Z][a-z][A-Z])|(?<=[a-z])(?=[A-Z][A-Za-z0-9]*)")
+        Dim wordBreakRegex As New Regex("(?<!^)(?=[A-Z][a-z])|(?<=[a-z])(?=[A-Z])")
+        Dim wordBreakCleanupRegex As New Regex("(?<!^)(?=[A-Z][a-z][A-Z])|(?<=[a-z])(?=[A-Z][A-Za-z0-9]*)")
 
         Dim defaultName As String
         If isTitle Then
             ' ToTitleCase capitalises the first letter of each word and leaves all-uppercase
             ' words such as acronyms unchanged.
-            defaultName = CultureInfo.InvariantCulture.TextInfo.ToTitleCase(myRegex3.Replace(myRegex.Replace(name, " "), ""))
+            defaultName = CultureInfo.InvariantCulture.TextInfo.ToTitleCase(wordBreakCleanupRegex.Replace(wordBreakRegex.Replace(name, " "), ""))
         Else
-            defaultName = myRegex3.Replace(myRegex.Replace(name, " "), "")
+            defaultName = wordBreakCleanupRegex.Replace(wordBreakRegex.Replace(name, " "), "")
         End If
         Return defaultName
     End Function
