@@ -173,8 +173,8 @@ Public Class clsTunebands
         ' A single count byte limits the list to 255 bands, and CByte throws OverflowException
         ' above that. Two bands encode to 1 + 2 × 10 = 21 bytes.
         out.Add(CByte(Count))
-        For Each ban In Me
-            out.AddRange(ban.EncodeBytes)
+        For Each band In Me
+            out.AddRange(band.EncodeBytes)
         Next
 
         Return out.ToArray
@@ -193,9 +193,9 @@ Public Class clsTunebands
 
         ' A count of 0 skips the loop and leaves the list empty.
         For i As Integer = 1 To intTunebandCount
-            Dim tune As New clsTuneband
-            tune.DecodeBytes(bytsBytes, intOffset)
-            Add(tune)
+            Dim band As New clsTuneband
+            band.DecodeBytes(bytsBytes, intOffset)
+            Add(band)
         Next
     End Sub
 End Class
@@ -215,8 +215,8 @@ Public Class clsTunewords
         ' A single count byte limits the list to 255 words, and CByte throws OverflowException
         ' above that. Three words encode to 1 + 3 × 6 = 19 bytes.
         out.Add(CByte(Count))
-        For Each ban In Me
-            out.AddRange(ban.EncodeBytes)
+        For Each word In Me
+            out.AddRange(word.EncodeBytes)
         Next
 
         Return out.ToArray
@@ -234,9 +234,9 @@ Public Class clsTunewords
         intOffset += 1
 
         For i As Integer = 1 To intTuneCount
-            Dim tune As New clsTuneWord
-            tune.DecodeBytes(bytsBytes, intOffset)
-            Add(tune)
+            Dim word As New clsTuneWord
+            word.DecodeBytes(bytsBytes, intOffset)
+            Add(word)
         Next
     End Sub
 End Class
