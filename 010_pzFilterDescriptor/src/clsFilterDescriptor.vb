@@ -109,11 +109,11 @@ Public Class clsFilterDescriptor
         End If
 
         'Calculate descriptor length (add 2 for this length word, add 16 for MD5 hash)
-        Dim uints As UInt16 = bytDescriptor.Count + 2 + 16
+        Dim uintDescriptorLength As UInt16 = bytDescriptor.Count + 2 + 16
 
         ' Goes right after the revision, at the position taken before any fields were added, so
         ' the hash below also covers the length.
-        bytDescriptor.InsertRange(intLengthWordPosition, BitConverter.GetBytes(uints))
+        bytDescriptor.InsertRange(intLengthWordPosition, BitConverter.GetBytes(uintDescriptorLength))
 
         'Finally, calculate a checksum
         bytDescriptor.AddRange(CreateMD5Hash(bytDescriptor.ToArray, 0))
