@@ -67,13 +67,13 @@ Public Class clsFilterDescriptor
 
     End Function
 
-    Private Function CreateMD5Hash(bytBytes As Byte(), intOffset As Integer) As Byte()
+    Private Function CreateMD5Hash(bytBytes As Byte(), intExcludedTailLength As Integer) As Byte()
 
         'Create the MD5 hash
         Using objMD5 As New System.Security.Cryptography.MD5CryptoServiceProvider
-            ' Hashes all but the last intOffset bytes. EncodeBytes passes 0 before the hash is
+            ' Hashes all but the last intExcludedTailLength bytes. EncodeBytes passes 0 before the hash is
             ' appended, and DecodeBytes passes 16 to leave out the stored hash.
-            CreateMD5Hash = objMD5.ComputeHash(bytBytes, 0, bytBytes.Length - intOffset)
+            CreateMD5Hash = objMD5.ComputeHash(bytBytes, 0, bytBytes.Length - intExcludedTailLength)
         End Using
 
     End Function
