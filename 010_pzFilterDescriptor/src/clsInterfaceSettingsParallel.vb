@@ -290,37 +290,37 @@ Imports pzExtensions
     Public Overrides Sub DecodeBytes(bytsBytes() As Byte, ByRef intOffset As Integer)
         ' This is the count byte written by EncodeBytes, and it is handed to every setting's
         ' decoder below.
-        Dim bytSettingsUsed As Integer = bytsBytes(intOffset)
+        Dim intUseSettingCount As Integer = bytsBytes(intOffset)
         intOffset += 1
 
         ' These calls must follow EncodeBytes call for call. A missing or swapped line makes
         ' every later setting read the wrong bytes.
-        Bits.ConditionalDecodeBytes(bytsBytes, intOffset, bytSettingsUsed)
-        InterfaceWidth.ConditionalDecodeBytes(bytsBytes, intOffset, bytSettingsUsed)
-        TuneWordMask.ConditionalDecodeBytes(bytsBytes, intOffset, bytSettingsUsed)
-        BandMask.ConditionalDecodeBytes(bytsBytes, intOffset, bytSettingsUsed)
-        MultiWordLoad.ConditionalDecodeBytes(bytsBytes, intOffset, bytSettingsUsed)
-        LoadOnSuccessiveEdges.ConditionalDecodeBytes(bytsBytes, intOffset, bytSettingsUsed)
-        LoadOrSTB_Polarity.ConditionalDecodeBytes(bytsBytes, intOffset, bytSettingsUsed)
-        LoadOrSTB_WakesMicro_Controller.ConditionalDecodeBytes(bytsBytes, intOffset, bytSettingsUsed)
-        FirstLoadHoldTime.ConditionalDecodeBytes(bytsBytes, intOffset, bytSettingsUsed)
-        LastLoadHoldTime.ConditionalDecodeBytes(bytsBytes, intOffset, bytSettingsUsed)
-        LoadSTB_AssertTime.ConditionalDecodeBytes(bytsBytes, intOffset, bytSettingsUsed)
-        LoadSTB_N_AssertTime.ConditionalDecodeBytes(bytsBytes, intOffset, bytSettingsUsed)
-        ParallelPortLS_Byte.ConditionalDecodeBytes(bytsBytes, intOffset, bytSettingsUsed)
-        ParallelPortMS_Byte.ConditionalDecodeBytes(bytsBytes, intOffset, bytSettingsUsed)
-        LoadOrSTB_Port.ConditionalDecodeBytes(bytsBytes, intOffset, bytSettingsUsed)
-        LoadOrSTB_Pin.ConditionalDecodeBytes(bytsBytes, intOffset, bytSettingsUsed)
-        PortD_OutputMaskAndSet.ConditionalDecodeBytes(bytsBytes, intOffset, bytSettingsUsed)
-        PortE_OutputMaskAndSet.ConditionalDecodeBytes(bytsBytes, intOffset, bytSettingsUsed)
-        PortR_OutputMaskAndSet.ConditionalDecodeBytes(bytsBytes, intOffset, bytSettingsUsed)
+        Bits.ConditionalDecodeBytes(bytsBytes, intOffset, intUseSettingCount)
+        InterfaceWidth.ConditionalDecodeBytes(bytsBytes, intOffset, intUseSettingCount)
+        TuneWordMask.ConditionalDecodeBytes(bytsBytes, intOffset, intUseSettingCount)
+        BandMask.ConditionalDecodeBytes(bytsBytes, intOffset, intUseSettingCount)
+        MultiWordLoad.ConditionalDecodeBytes(bytsBytes, intOffset, intUseSettingCount)
+        LoadOnSuccessiveEdges.ConditionalDecodeBytes(bytsBytes, intOffset, intUseSettingCount)
+        LoadOrSTB_Polarity.ConditionalDecodeBytes(bytsBytes, intOffset, intUseSettingCount)
+        LoadOrSTB_WakesMicro_Controller.ConditionalDecodeBytes(bytsBytes, intOffset, intUseSettingCount)
+        FirstLoadHoldTime.ConditionalDecodeBytes(bytsBytes, intOffset, intUseSettingCount)
+        LastLoadHoldTime.ConditionalDecodeBytes(bytsBytes, intOffset, intUseSettingCount)
+        LoadSTB_AssertTime.ConditionalDecodeBytes(bytsBytes, intOffset, intUseSettingCount)
+        LoadSTB_N_AssertTime.ConditionalDecodeBytes(bytsBytes, intOffset, intUseSettingCount)
+        ParallelPortLS_Byte.ConditionalDecodeBytes(bytsBytes, intOffset, intUseSettingCount)
+        ParallelPortMS_Byte.ConditionalDecodeBytes(bytsBytes, intOffset, intUseSettingCount)
+        LoadOrSTB_Port.ConditionalDecodeBytes(bytsBytes, intOffset, intUseSettingCount)
+        LoadOrSTB_Pin.ConditionalDecodeBytes(bytsBytes, intOffset, intUseSettingCount)
+        PortD_OutputMaskAndSet.ConditionalDecodeBytes(bytsBytes, intOffset, intUseSettingCount)
+        PortE_OutputMaskAndSet.ConditionalDecodeBytes(bytsBytes, intOffset, intUseSettingCount)
+        PortR_OutputMaskAndSet.ConditionalDecodeBytes(bytsBytes, intOffset, intUseSettingCount)
 
         ' PinPurposes decodes here, between PortR_OutputMaskAndSet and DuplicateInfo, matching
         ' where EncodeBytes placed its bytes.
-        PinPurposes.ConditionalDecodeBytes(bytsBytes, intOffset, bytSettingsUsed)
+        PinPurposes.ConditionalDecodeBytes(bytsBytes, intOffset, intUseSettingCount)
 
-        DuplicateInfo.ConditionalDecodeBytes(bytsBytes, intOffset, bytSettingsUsed)
-        IMF_Features.ConditionalDecodeBytes(bytsBytes, intOffset, bytSettingsUsed)
+        DuplicateInfo.ConditionalDecodeBytes(bytsBytes, intOffset, intUseSettingCount)
+        IMF_Features.ConditionalDecodeBytes(bytsBytes, intOffset, intUseSettingCount)
 
     End Sub
 
