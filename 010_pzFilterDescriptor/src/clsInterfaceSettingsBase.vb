@@ -23,7 +23,7 @@ Public MustInherit Class clsInterfaceSettingsBase
             AsByteId = Convert.ToByte(TuneInterfaceID)
         End Get
         Set(value As Byte)
-            TuneInterfaceID = CType(CObj(value), enumTuneInterfaceID)
+            TuneInterfaceID = CType(value, enumTuneInterfaceID)
         End Set
     End Property
 
