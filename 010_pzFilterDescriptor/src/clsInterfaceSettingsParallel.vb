@@ -244,7 +244,7 @@ Imports pzExtensions
 
         ' The count goes ahead of the settings so the decoder has it before reading any of
         ' them.
-        lstBytes.AddRange(New Byte() {UseSettingCount})
+        lstBytes.Add(UseSettingCount)
 
         ' Every call is passed the same list, so the order of these calls is the order of the
         ' bytes in the output.

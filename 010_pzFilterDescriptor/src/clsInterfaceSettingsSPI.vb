@@ -91,7 +91,7 @@ Public Class clsInterfaceSettingsSPI
         lstBytes.AddRange(MyBase.EncodeBytes)
         ' The count byte comes after the base bytes and before the settings, which is where
         ' DecodeBytes expects to find it.
-        lstBytes.AddRange(New Byte() {UseSettingCount})
+        lstBytes.Add(UseSettingCount)
 
         ' Settings are written in the same order that DecodeBytes reads them back. Reordering
         ' either list alone will misalign every setting after the change.

@@ -98,7 +98,7 @@ Imports System.Xml.Serialization
         Dim lstBytes As New List(Of Byte)
         lstBytes.AddRange(MyBase.EncodeBytes)
         ' The count byte must directly follow the base bytes, because DecodeBytes reads it first.
-        lstBytes.AddRange(New Byte() {UseSettingCount})
+        lstBytes.Add(UseSettingCount)
         Bits.ConditionalEncodeBytes(lstBytes)
         TuneWordMask.ConditionalEncodeBytes(lstBytes)
         BandMask.ConditionalEncodeBytes(lstBytes)
