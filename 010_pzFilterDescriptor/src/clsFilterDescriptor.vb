@@ -67,13 +67,13 @@ Public Class clsFilterDescriptor
 
     End Function
 
-    Private Function CreateMD5Hash(bytBytes As Byte(), intOffset As Integer) As Byte()
+    Private Function CreateMD5Hash(bytBytes As Byte(), intExcludedTailLength As Integer) As Byte()
 
         'Create the MD5 hash
         Using objMD5 As New System.Security.Cryptography.MD5CryptoServiceProvider
-            ' Hashes all but the last intOffset bytes. EncodeBytes passes 0 before the hash is
+            ' Hashes all but the last intExcludedTailLength bytes. EncodeBytes passes 0 before the hash is
             ' appended, and DecodeBytes passes 16 to leave out the stored hash.
-            CreateMD5Hash = objMD5.ComputeHash(bytBytes, 0, bytBytes.Length - intOffset)
+            CreateMD5Hash = objMD5.ComputeHash(bytBytes, 0, bytBytes.Length - intExcludedTailLength)
         End Using
 
     End Function
@@ -109,11 +109,11 @@ Public Class clsFilterDescriptor
         End If
 
         'Calculate descriptor length (add 2 for this length word, add 16 for MD5 hash)
-        Dim uints As UInt16 = bytDescriptor.Count + 2 + 16
+        Dim uintDescriptorLength As UInt16 = bytDescriptor.Count + 2 + 16
 
         ' Goes right after the revision, at the position taken before any fields were added, so
         ' the hash below also covers the length.
-        bytDescriptor.InsertRange(intLengthWordPosition, BitConverter.GetBytes(uints))
+        bytDescriptor.InsertRange(intLengthWordPosition, BitConverter.GetBytes(uintDescriptorLength))
 
         'Finally, calculate a checksum
         bytDescriptor.AddRange(CreateMD5Hash(bytDescriptor.ToArray, 0))
