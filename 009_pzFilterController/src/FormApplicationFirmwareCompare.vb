@@ -34,10 +34,10 @@ Public Class FormApplicationFirmwareCompare
 
         ' extract the dictionary keys into lists for easy indexing
         ' because the keys should be in the same order now, this will be a whole lot easier
-        Dim intSourceKeys As List(Of String) = mdicSource.Keys.ToList()
+        Dim lstSourceKeys As List(Of String) = mdicSource.Keys.ToList()
         ' Rows pair keys by position, not by name, so one setting missing from either side shifts
         ' every later row out of line and marks it red.
-        Dim intReadKeys As List(Of String) = mdicRead.Keys.ToList()
+        Dim lstReadKeys As List(Of String) = mdicRead.Keys.ToList()
 
         'add items to comparison grid
         Dim objRow As DataGridViewRow
@@ -56,7 +56,7 @@ Public Class FormApplicationFirmwareCompare
             ' fill in the data
             If (intIndex < mdicSource.Keys.Count) Then
                 ' get the source key
-                strKey = intSourceKeys(intIndex)
+                strKey = lstSourceKeys(intIndex)
                 ' fill in the cells
                 objRow.Cells(0).Value = strKey
                 ' The key comes from the same dictionary's Keys, so this lookup always finds it.
@@ -64,7 +64,7 @@ Public Class FormApplicationFirmwareCompare
             End If
             If (intIndex < mdicRead.Keys.Count) Then
                 ' get the destination keys
-                strKey = intReadKeys(intIndex)
+                strKey = lstReadKeys(intIndex)
                 ' fill in the cells
                 objRow.Cells(2).Value = strKey
                 objRow.Cells(3).Value = mdicRead(strKey)

@@ -238,7 +238,7 @@ Public Class clsFilterControllerFunctions
 
     Public Function AppMode(ByRef enuBootloaderMode As clsFilterControllerFunctions.enumBootloaderMode) As Boolean
 
-        Dim bytAppModeCode As Boolean = False           ' app mode code
+        Dim bResult As Boolean = False                  ' func result
         Dim cBuffer() As Byte = Nothing                 ' for read data
 
         If _objSerialPort.TransmitPacket(MsgCommand.mcReadBootLoaderMode, cBuffer) Then
@@ -247,12 +247,12 @@ Public Class clsFilterControllerFunctions
             If _objSerialPort.ReceivePacket(cBuffer, _lngTimeOut) > 0 Then
                 ' 1 means bootloader and 2 means application. Any other byte is stored as it is.
                 enuBootloaderMode = CType(cBuffer(0), enumBootloaderMode)
-                bytAppModeCode = True
+                bResult = True
             End If
 
         End If
 
-        Return bytAppModeCode
+        Return bResult
 
     End Function
 
@@ -270,15 +270,15 @@ Public Class clsFilterControllerFunctions
 
     Public Function BootLoaderVersion(ByRef cVersion As Byte) As Boolean
 
-        Dim lstBuffer() As Byte = Nothing               ' for read data
+        Dim cBuffer() As Byte = Nothing                 ' for read data
         Dim bResult As Boolean = False                  ' func result
 
         ' transmit the command
-        If _objSerialPort.TransmitPacket(MsgCommand.mcReadBootLoaderVersion, lstBuffer) Then
+        If _objSerialPort.TransmitPacket(MsgCommand.mcReadBootLoaderVersion, cBuffer) Then
 
             ' receive answer
-            If _objSerialPort.ReceivePacket(lstBuffer, 10) > 0 Then
-                cVersion = lstBuffer(0)
+            If _objSerialPort.ReceivePacket(cBuffer, 10) > 0 Then
+                cVersion = cBuffer(0)
                 bResult = True
             End If
 
@@ -1063,7 +1063,7 @@ Public Class clsFilterControllerFunctions
     Public Function ProgramApplication(ByVal sHexFile As String) As Boolean
 
         Dim nFileHandle As Integer                  'File descriptor for hex file
-        Dim bytData As String                       'Data from each line of the hex file
+        Dim sHexLine As String                      'Data from each line of the hex file
         Dim HexLineInfo As FirmwareRecord           'A structure holding each field of the hex file line.
         Dim nLineAddress As Integer                 'Where hex line wants to write
         Dim nLineLength As Integer                  ' As is said.
@@ -1087,12 +1087,12 @@ Public Class clsFilterControllerFunctions
 
             'The following is a one line parser to build the structure for each line.
             Do Until EOF(nFileHandle)                             'Read until end of file
-                bytData = LineInput(nFileHandle)                          'Read hex line
+                sHexLine = LineInput(nFileHandle)                          'Read hex line
                 fProgressIndicator.HandleProgressUpdate((nLine * 100) \ nLines)
                 nLine += 1
                 ' Records that are not data, or that fail the checksum, are passed over without
                 ' error.
-                If ReadHexLine(bytData, HexLineInfo) Then        'Break it into a structure
+                If ReadHexLine(sHexLine, HexLineInfo) Then        'Break it into a structure
 
                     With HexLineInfo
                         ' Hex records store the address high byte first, while SendADDRESS sends
@@ -1208,7 +1208,7 @@ Public Class clsFilterControllerFunctions
     Public Function VerifyApplication(ByVal sHexFile As String) As Boolean
 
         Dim nFileHandle As Integer                  'File descriptor for hex file
-        Dim bytData As String                       'Data from a hex line
+        Dim sHexLine As String                      'Data from a hex line
         Dim HexLineInfo As FirmwareRecord           'Used to fill data structure with a hex file line
         Dim bytBuffer() As Byte = Nothing           'Verify buffer, so we can verify one segement of a line at a time and also partial lines.
         Dim i As Integer
@@ -1222,8 +1222,8 @@ Public Class clsFilterControllerFunctions
             FileOpen(nFileHandle, sHexFile, OpenMode.Input)
 
             Do Until EOF(nFileHandle)                             'Read until end of file
-                bytData = LineInput(nFileHandle)                            'Read hex line
-                If Not ReadHexLine(bytData, HexLineInfo) Then Continue Do
+                sHexLine = LineInput(nFileHandle)                            'Read hex line
+                If Not ReadHexLine(sHexLine, HexLineInfo) Then Continue Do
 
                 With HexLineInfo
                     nLineAddress = CInt(.Address(0) * 256 + .Address(1))  'Build address from two bytes
@@ -1277,7 +1277,7 @@ Public Class clsFilterControllerFunctions
     Public Function CompareFirmware(ByVal sHexFile As String) As Boolean
 
         Dim nFileHandle As Integer                  'File descriptor for hex file
-        Dim bytData As String                       'Data from a hex line
+        Dim sHexLine As String                      'Data from a hex line
         Dim HexLineInfo As FirmwareRecord           'Used to fill data structure with a hex file line
         Dim nLines As Integer                       'Total number of lines in hex file.
         Dim bytBuffer() As Byte = Nothing           'Verify buffer, so we can verify one segement of a line at a time and also partial lines.
@@ -1302,12 +1302,12 @@ Public Class clsFilterControllerFunctions
             fProgressIndicator.Info = "Comparing in flash version with programmed file."
 
             Do Until EOF(nFileHandle)                             'Read until end of file
-                bytData = LineInput(nFileHandle)                          'Read hex line
+                sHexLine = LineInput(nFileHandle)                          'Read hex line
 
                 fProgressIndicator.HandleProgressUpdate((nProgressCounter * 100) \ nLines)
                 nProgressCounter += 1
 
-                If ReadHexLine(bytData, HexLineInfo) Then        'Read hex line into a structure
+                If ReadHexLine(sHexLine, HexLineInfo) Then        'Read hex line into a structure
                     With HexLineInfo
                         nLineAddress = CInt(.Address(0) * 256 + .Address(1))  'Build address from two bytes
                         nLineLength = .ByteCount                              'Length of this line in bytes.
