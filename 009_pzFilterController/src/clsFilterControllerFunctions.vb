@@ -1097,7 +1097,7 @@ Public Class clsFilterControllerFunctions
                     With HexLineInfo
                         ' Hex records store the address high byte first, while SendADDRESS sends
                         ' the low byte first. Record bytes 12 F8 give &H12F8.
-                        nLineAddress = CInt(.Address(0) * 256 + .Address(1))
+                        nLineAddress = .Address(0) * 256 + .Address(1)
                         nLineLength = .ByteCount
 
                         ' Only lines that reach address 4 or beyond are written. A 2-byte line at
@@ -1226,7 +1226,7 @@ Public Class clsFilterControllerFunctions
                 If Not ReadHexLine(sHexLine, HexLineInfo) Then Continue Do
 
                 With HexLineInfo
-                    nLineAddress = CInt(.Address(0) * 256 + .Address(1))  'Build address from two bytes
+                    nLineAddress = .Address(0) * 256 + .Address(1)  'Build address from two bytes
                     nLineLength = .ByteCount                              'Length of this line in bytes.
 
                     If nLineLength >= 4 Or nLineAddress + nLineLength >= 4 Then
@@ -1309,7 +1309,7 @@ Public Class clsFilterControllerFunctions
 
                 If ReadHexLine(sHexLine, HexLineInfo) Then        'Read hex line into a structure
                     With HexLineInfo
-                        nLineAddress = CInt(.Address(0) * 256 + .Address(1))  'Build address from two bytes
+                        nLineAddress = .Address(0) * 256 + .Address(1)  'Build address from two bytes
                         nLineLength = .ByteCount                              'Length of this line in bytes.
 
                         If nLineLength >= 4 Or nLineAddress + nLineLength >= 4 Then
