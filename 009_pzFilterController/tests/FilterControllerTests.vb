@@ -1,5 +1,5 @@
 ''' <summary>
-''' Jobs C1 to C9 through clsFilterControllerFunctions over the pseudo-terminal to the stand-in
+''' The commands of clsFilterControllerFunctions, sent over the pseudo-terminal to the stand-in
 ''' controller, and the error paths they rest on. Each test sets the controller state it reads.
 ''' </summary>
 Public Class FilterControllerTests
@@ -15,7 +15,7 @@ Public Class FilterControllerTests
     End Sub
 
     <Fact>
-    Public Sub C1_DisconnectAndConnectAgain()
+    Public Sub DisconnectAndConnectAgain()
         Dim intGeneration As Integer
         Ctrl.Disconnect()
         Assert.False(Ctrl.IsConnected)
@@ -26,7 +26,7 @@ Public Class FilterControllerTests
     End Sub
 
     <Fact>
-    Public Sub C2_Identity()
+    Public Sub ReadsIdentity()
         Dim bytValue As Byte, strText As String = Nothing, intValue As Integer
         Dim enuMode As clsFilterControllerFunctions.enumBootloaderMode
         Assert.True(Ctrl.BootLoaderVersion(bytValue)) : Assert.Equal(3, bytValue)
@@ -41,7 +41,7 @@ Public Class FilterControllerTests
     End Sub
 
     <Fact>
-    Public Sub C3_PowerAndVoltages()
+    Public Sub PowerAndVoltages()
         Dim objBoard As New clsControllerBoard, intRaw As UShort
         Dim enuVCC As clsFilterControllerFunctions.enumVCCStatus, enuBias As clsFilterControllerFunctions.enumHighBiasStatus
         Assert.True(Ctrl.SetVCCVoltage(clsFilterControllerFunctions.enuVCCVoltage.V5_0))
@@ -73,7 +73,7 @@ Public Class FilterControllerTests
     End Sub
 
     <Fact>
-    Public Sub C4_FaultStatusAndInputPort()
+    Public Sub FaultStatusAndInputPort()
         Dim booValue As Boolean = True
         Assert.True(Ctrl.ReadFaultStatus(booValue))
         Assert.True(Ctrl.ReadFaultStatus(booValue)) : Assert.False(booValue)
@@ -85,7 +85,7 @@ Public Class FilterControllerTests
     End Sub
 
     <Fact>
-    Public Sub C5_FlashBlocksAcrossPagesAndSerialNumber()
+    Public Sub FlashBlocksAcrossPagesAndSerialNumber()
         Dim bytOld As Byte() = Enumerable.Repeat(CByte(&HA5), 512).ToArray()
         Dim bytNew As Byte() = Enumerable.Range(0, 300).Select(Function(i) CByte(i And 255)).ToArray()
         Dim bytRead As Byte() = Nothing, lngSerial As Long
@@ -100,7 +100,7 @@ Public Class FilterControllerTests
     End Sub
 
     <Fact>
-    Public Sub C6_CarrierEEPROMHonoursWriteProtect()
+    Public Sub CarrierEEPROMHonoursWriteProtect()
         Dim bytData As Byte() = Enumerable.Range(0, 200).Select(Function(i) CByte(255 - i)).ToArray()
         Dim bytRead As Byte() = Nothing
         Assert.True(Ctrl.SetEEPROMWP(True))
@@ -112,7 +112,7 @@ Public Class FilterControllerTests
     End Sub
 
     <Fact>
-    Public Sub C7_SetAndTuneTuneInterface()
+    Public Sub SetAndTuneTuneInterface()
         Dim booReady As Boolean
         Assert.True(Ctrl.SetTuneInterface(New Byte() {1, 3, 1, 1, 12}))
         Assert.True(Ctrl.PowerEnable(True))
@@ -124,8 +124,8 @@ Public Class FilterControllerTests
     End Sub
 
     <Fact>
-    Public Sub C8_ProgramVerifyAndCompareFirmware()
-        Dim strHex As String = WriteHex("c8", HexRecord(&H3000, 16), HexRecord(&H3010, 16), HexRecord(&H30F8, 16), HexRecord(&H3108, 8), ":00000001FF")
+    Public Sub ProgramVerifyAndCompareFirmware()
+        Dim strHex As String = WriteHex("firmware", HexRecord(&H3000, 16), HexRecord(&H3010, 16), HexRecord(&H30F8, 16), HexRecord(&H3108, 8), ":00000001FF")
         Assert.True(Ctrl.ProgramApplication(strHex))
         Assert.True(Ctrl.VerifyApplication(strHex))
         Assert.Equal({"3000", "3010", "30F8", "3108"}, CompareRows(strHex).Select(Function(r) CStr(r.Cells(0).Value)))
@@ -147,7 +147,7 @@ Public Class FilterControllerTests
     End Sub
 
     <Fact>
-    Public Sub C9_BootFlagResetStoreCRCAndSendCommand()
+    Public Sub BootFlagResetStoreCRCAndSendCommand()
         Dim enuMode As clsFilterControllerFunctions.enumBootloaderMode
         Assert.False(Ctrl.SendCommand(&HEE, 0))
         Assert.True(Ctrl.SetBootFlag())
