@@ -1,5 +1,5 @@
 ''' <summary>
-''' Runs jobs C1 to C9 of the filter controller against the stand-in controller on a socat
+''' Runs the filter controller's commands against the stand-in controller on a socat
 ''' pseudo-terminal pair, on input made here, and prints each result. Run under Xvfb: programming
 ''' shows a progress window and the comparison opens FormApplicationFirmwareCompare.
 ''' </summary>
@@ -12,26 +12,26 @@ Module Program
             Dim objCtrl As New clsFilterControllerFunctions
             Dim bytB As Byte, strS As String = Nothing, intI As Integer, lngL As Long, booB As Boolean, bytBuf As Byte() = Nothing
 
-            ' C1
+            ' Connect
             objCtrl.Connect(objLine.PortName)
-            Console.WriteLine($"C1 Connect {objLine.PortName}: IsConnected = {objCtrl.IsConnected}")
+            Console.WriteLine($"Connect {objLine.PortName}: IsConnected = {objCtrl.IsConnected}")
 
-            ' C2
-            Console.WriteLine($"C2 BootLoaderVersion {objCtrl.BootLoaderVersion(bytB)}: {bytB}")
-            Console.WriteLine($"C2 BootLoaderPartNumber {objCtrl.BootLoaderPartNumber(strS)}: {strS}")
+            ' Identity
+            Console.WriteLine($"BootLoaderVersion {objCtrl.BootLoaderVersion(bytB)}: {bytB}")
+            Console.WriteLine($"BootLoaderPartNumber {objCtrl.BootLoaderPartNumber(strS)}: {strS}")
             Dim enuMode As clsFilterControllerFunctions.enumBootloaderMode
-            Console.WriteLine($"C2 AppMode {objCtrl.AppMode(enuMode)}: {enuMode}")
-            Console.WriteLine($"C2 ApplicationMajorVersion {objCtrl.ApplicationMajorVersion(bytB)}: {bytB}")
-            Console.WriteLine($"C2 ApplicationMinorVersion {objCtrl.ApplicationMinorVersion(bytB)}: {bytB}")
-            Console.WriteLine($"C2 ApplicationPartNumber {objCtrl.ApplicationPartNumber(strS)}: {strS}")
-            Console.WriteLine($"C2 ReadFWFiltDescriptorVersion {objCtrl.ReadFWFiltDescriptorVersion(intI)}: {intI:X4}h")
-            Console.WriteLine($"C2 ReadProtocolGeneration {objCtrl.ReadProtocolGeneration(intI)}: {intI}")
-            Console.WriteLine($"C2 CopyRight {objCtrl.CopyRight(strS)}: {strS}")
+            Console.WriteLine($"AppMode {objCtrl.AppMode(enuMode)}: {enuMode}")
+            Console.WriteLine($"ApplicationMajorVersion {objCtrl.ApplicationMajorVersion(bytB)}: {bytB}")
+            Console.WriteLine($"ApplicationMinorVersion {objCtrl.ApplicationMinorVersion(bytB)}: {bytB}")
+            Console.WriteLine($"ApplicationPartNumber {objCtrl.ApplicationPartNumber(strS)}: {strS}")
+            Console.WriteLine($"ReadFWFiltDescriptorVersion {objCtrl.ReadFWFiltDescriptorVersion(intI)}: {intI:X4}h")
+            Console.WriteLine($"ReadProtocolGeneration {objCtrl.ReadProtocolGeneration(intI)}: {intI}")
+            Console.WriteLine($"CopyRight {objCtrl.CopyRight(strS)}: {strS}")
 
-            ' C3
-            Console.WriteLine($"C3 SetVCCVoltage(V5_0) {objCtrl.SetVCCVoltage(clsFilterControllerFunctions.enuVCCVoltage.V5_0)}, SetHighBiasVoltage(120) {objCtrl.SetHighBiasVoltage(120)}, SetVCCIOVoltage(3300) {objCtrl.SetVCCIOVoltage(3300)}, PowerEnable(True) {objCtrl.PowerEnable(True)}")
+            ' Power and voltages
+            Console.WriteLine($"SetVCCVoltage(V5_0) {objCtrl.SetVCCVoltage(clsFilterControllerFunctions.enuVCCVoltage.V5_0)}, SetHighBiasVoltage(120) {objCtrl.SetHighBiasVoltage(120)}, SetVCCIOVoltage(3300) {objCtrl.SetVCCIOVoltage(3300)}, PowerEnable(True) {objCtrl.PowerEnable(True)}")
             Dim enuVCC As clsFilterControllerFunctions.enumVCCStatus, enuBias As clsFilterControllerFunctions.enumHighBiasStatus
-            Console.WriteLine($"C3 GetVCCStatus {objCtrl.GetVCCStatus(enuVCC)}: {enuVCC}, GetHighBiasStatus {objCtrl.GetHighBiasStatus(enuBias)}: {enuBias}")
+            Console.WriteLine($"GetVCCStatus {objCtrl.GetVCCStatus(enuVCC)}: {enuVCC}, GetHighBiasStatus {objCtrl.GetHighBiasStatus(enuBias)}: {enuBias}")
             Dim intRaw As UShort
             PrintVolts("GetVCCVoltage", objCtrl.GetVCCVoltage(intRaw), intRaw, clsControllerBoard.enumADC.VCC)
             PrintVolts("GetHighBiasVoltage", objCtrl.GetHighBiasVoltage(intRaw), intRaw, clsControllerBoard.enumADC.HIGH_BIAS)
@@ -39,24 +39,24 @@ Module Program
             PrintVolts("GetVinVoltage", objCtrl.GetVinVoltage(intRaw), intRaw, clsControllerBoard.enumADC.VIN)
             PrintVolts("GetP3V3Voltage", objCtrl.GetP3V3Voltage(intRaw), intRaw, clsControllerBoard.enumADC.P3V3)
 
-            ' C4
-            Console.WriteLine($"C4 ReadFaultStatus {objCtrl.ReadFaultStatus(booB)}: faulted = {booB} (latched at power-up)")
-            Console.WriteLine($"C4 ReadFaultStatus {objCtrl.ReadFaultStatus(booB)}: faulted = {booB} (cleared by the read)")
-            Console.WriteLine($"C4 ReadInputPort(PORTD0) {objCtrl.ReadInputPort(clsFilterControllerFunctions.PortPinMap.PORTD0, booB)}: set = {booB}")
+            ' Fault status and input port
+            Console.WriteLine($"ReadFaultStatus {objCtrl.ReadFaultStatus(booB)}: faulted = {booB} (latched at power-up)")
+            Console.WriteLine($"ReadFaultStatus {objCtrl.ReadFaultStatus(booB)}: faulted = {booB} (cleared by the read)")
+            Console.WriteLine($"ReadInputPort(PORTD0) {objCtrl.ReadInputPort(clsFilterControllerFunctions.PortPinMap.PORTD0, booB)}: set = {booB}")
 
-            ' C5
+            ' Flash blocks and serial number
             Dim bytBlock As Byte() = Enumerable.Range(0, 300).Select(Function(i) CByte(i * 7 And 255)).ToArray()
-            Console.WriteLine($"C5 WriteFlashBlock(2080h, 300 bytes) {objCtrl.WriteFlashBlock(&H2080, 300, bytBlock)}")
-            Console.WriteLine($"C5 ReadFlashBlock(2080h, 300) {objCtrl.ReadFlashBlock(&H2080, 300, bytBuf)}: equal = {bytBuf.SequenceEqual(bytBlock)}")
-            Console.WriteLine($"C5 WriteSerialNumber(123456) {objCtrl.WriteSerialNumber(123456)}, ReadSerialNumber {objCtrl.ReadSerialNumber(lngL)}: {lngL}")
+            Console.WriteLine($"WriteFlashBlock(2080h, 300 bytes) {objCtrl.WriteFlashBlock(&H2080, 300, bytBlock)}")
+            Console.WriteLine($"ReadFlashBlock(2080h, 300) {objCtrl.ReadFlashBlock(&H2080, 300, bytBuf)}: equal = {bytBuf.SequenceEqual(bytBlock)}")
+            Console.WriteLine($"WriteSerialNumber(123456) {objCtrl.WriteSerialNumber(123456)}, ReadSerialNumber {objCtrl.ReadSerialNumber(lngL)}: {lngL}")
 
-            ' C6
+            ' Carrier EEPROM
             Dim bytEE As Byte() = System.Text.Encoding.ASCII.GetBytes("carrier EEPROM")
-            Console.WriteLine($"C6 SetEEPROMWP(True) {objCtrl.SetEEPROMWP(True)}, WriteCarrierEEPROM {objCtrl.WriteCarrierEEPROM(&H100, CByte(bytEE.Length), bytEE)} (refused)")
-            Console.WriteLine($"C6 SetEEPROMWP(False) {objCtrl.SetEEPROMWP(False)}, WriteCarrierEEPROM {objCtrl.WriteCarrierEEPROM(&H100, CByte(bytEE.Length), bytEE)}")
-            Console.WriteLine($"C6 ReadCarrierEEPROM(100h) {objCtrl.ReadCarrierEEPROM(&H100, CByte(bytEE.Length), bytBuf)}: {System.Text.Encoding.ASCII.GetString(bytBuf)}")
+            Console.WriteLine($"SetEEPROMWP(True) {objCtrl.SetEEPROMWP(True)}, WriteCarrierEEPROM {objCtrl.WriteCarrierEEPROM(&H100, CByte(bytEE.Length), bytEE)} (refused)")
+            Console.WriteLine($"SetEEPROMWP(False) {objCtrl.SetEEPROMWP(False)}, WriteCarrierEEPROM {objCtrl.WriteCarrierEEPROM(&H100, CByte(bytEE.Length), bytEE)}")
+            Console.WriteLine($"ReadCarrierEEPROM(100h) {objCtrl.ReadCarrierEEPROM(&H100, CByte(bytEE.Length), bytBuf)}: {System.Text.Encoding.ASCII.GetString(bytBuf)}")
 
-            ' C7, with the tune-interface bytes of a filter descriptor
+            ' Tune interface, with the tune-interface bytes of a filter descriptor
             Dim objDescriptor As pzFilterDescriptor.clsFilterDescriptor = pzFilterDescriptor.clsFilterDescriptor.CreateTemplate()
             With objDescriptor.TuneInterfaces.SPI
                 .UseInterface = True
@@ -64,16 +64,16 @@ Module Program
                 .Bits.UseSetting = True
             End With
             Dim bytTune As Byte() = objDescriptor.TuneInterfaces.EncodeBytes()
-            Console.WriteLine($"C7 SetTuneInterface({BitConverter.ToString(bytTune)}) {objCtrl.SetTuneInterface(bytTune)}")
-            Console.WriteLine($"C7 TuneTuneInterface(1000, 7) {objCtrl.TuneTuneInterface(1000, 7)}, ReadInputPort {objCtrl.ReadInputPort(clsFilterControllerFunctions.PortPinMap.PORTD0, booB)}: tune ready = {booB}")
+            Console.WriteLine($"SetTuneInterface({BitConverter.ToString(bytTune)}) {objCtrl.SetTuneInterface(bytTune)}")
+            Console.WriteLine($"TuneTuneInterface(1000, 7) {objCtrl.TuneTuneInterface(1000, 7)}, ReadInputPort {objCtrl.ReadInputPort(clsFilterControllerFunctions.PortPinMap.PORTD0, booB)}: tune ready = {booB}")
 
-            ' C8
+            ' Program, verify and compare firmware
             Dim strHex As String = Path.Combine(Path.GetTempPath(), "pzFilterController.Example.hex")
             File.WriteAllLines(strHex, {HexRecord(&H1000, 16), HexRecord(&H1010, 16), HexRecord(&H10F8, 16), HexRecord(&H1108, 8), ":00000001FF"})
-            Console.WriteLine($"C8 hex file {strHex}:{Environment.NewLine}   {String.Join(Environment.NewLine & "   ", File.ReadAllLines(strHex))}")
-            Console.WriteLine($"C8 ProgramApplication {objCtrl.ProgramApplication(strHex)}")
-            Console.WriteLine($"C8 VerifyApplication {objCtrl.VerifyApplication(strHex)}")
-            Console.WriteLine($"C8 CompareFirmware {objCtrl.CompareFirmware(strHex)}")
+            Console.WriteLine($"Hex file {strHex}:{Environment.NewLine}   {String.Join(Environment.NewLine & "   ", File.ReadAllLines(strHex))}")
+            Console.WriteLine($"ProgramApplication {objCtrl.ProgramApplication(strHex)}")
+            Console.WriteLine($"VerifyApplication {objCtrl.VerifyApplication(strHex)}")
+            Console.WriteLine($"CompareFirmware {objCtrl.CompareFirmware(strHex)}")
             Dim objCompare As Form = Application.OpenForms.OfType(Of FormApplicationFirmwareCompare)().First()
             For Each objRow As DataGridViewRow In objCompare.Controls.OfType(Of DataGridView)().First().Rows
                 Console.WriteLine($"   {objRow.Cells(0).Value} {objRow.Cells(1).Value} | {objRow.Cells(2).Value} {objRow.Cells(3).Value} | red: {objRow.Cells(1).Style.BackColor = Drawing.Color.Red}")
@@ -82,22 +82,22 @@ Module Program
             AddHandler objClose.Tick, Sub() objCompare.Close()
             objClose.Start()
             Application.Run(objCompare)
-            Console.WriteLine("C8 comparison window shown and closed")
+            Console.WriteLine("Comparison window shown and closed")
 
-            ' C9
-            Console.WriteLine($"C9 SendCommand(43h PowerEnable, 0) {objCtrl.SendCommand(&H43, 1, {0})}, GetVCCStatus {objCtrl.GetVCCStatus(enuVCC)}: {enuVCC}")
-            Console.WriteLine($"C9 SetBootFlag {objCtrl.SetBootFlag()}, ResetController {objCtrl.ResetController()}, AppMode {objCtrl.AppMode(enuMode)}: {enuMode}")
-            Console.WriteLine($"C9 StoreAppCRC {objCtrl.StoreAppCRC()}, ResetController {objCtrl.ResetController()}, AppMode {objCtrl.AppMode(enuMode)}: {enuMode}")
+            ' Raw command, boot flag, reset and stored CRC
+            Console.WriteLine($"SendCommand(43h PowerEnable, 0) {objCtrl.SendCommand(&H43, 1, {0})}, GetVCCStatus {objCtrl.GetVCCStatus(enuVCC)}: {enuVCC}")
+            Console.WriteLine($"SetBootFlag {objCtrl.SetBootFlag()}, ResetController {objCtrl.ResetController()}, AppMode {objCtrl.AppMode(enuMode)}: {enuMode}")
+            Console.WriteLine($"StoreAppCRC {objCtrl.StoreAppCRC()}, ResetController {objCtrl.ResetController()}, AppMode {objCtrl.AppMode(enuMode)}: {enuMode}")
 
-            ' C1
+            ' Disconnect
             objCtrl.Disconnect()
-            Console.WriteLine($"C1 Disconnect: IsConnected = {objCtrl.IsConnected}")
+            Console.WriteLine($"Disconnect: IsConnected = {objCtrl.IsConnected}")
         End Using
     End Sub
 
     ' Prints a raw reading and the volts clsControllerBoard makes of it.
     Private Sub PrintVolts(ByVal strName As String, ByVal booResult As Boolean, ByVal intRaw As UShort, ByVal enuADC As clsControllerBoard.enumADC)
-        Console.WriteLine($"C3 {strName} {booResult}: raw {intRaw:X4}h = {New clsControllerBoard().GetVoltage(enuADC, intRaw):0.00} V")
+        Console.WriteLine($"{strName} {booResult}: raw {intRaw:X4}h = {New clsControllerBoard().GetVoltage(enuADC, intRaw):0.00} V")
     End Sub
 
     ' An Intel HEX data record of intCount bytes at intAddress; byte i holds the low byte of the address + i.
