@@ -10,23 +10,23 @@ Module Program
         MonoSerialPortPatch.MonoSerialPortPatch.Apply()
         Using objLine As New FilterControllerStandIn.StandInLine()
             Dim objCtrl As New clsFilterControllerFunctions
-            Dim bytB As Byte, strS As String = Nothing, intI As Integer, lngL As Long, booB As Boolean, bytBuf As Byte() = Nothing
+            Dim bytVersion As Byte, strText As String = Nothing, intValue As Integer, lngSerial As Long, booValue As Boolean, bytRead As Byte() = Nothing
 
             ' Connect
             objCtrl.Connect(objLine.PortName)
             Console.WriteLine($"Connect {objLine.PortName}: IsConnected = {objCtrl.IsConnected}")
 
             ' Identity
-            Console.WriteLine($"BootLoaderVersion {objCtrl.BootLoaderVersion(bytB)}: {bytB}")
-            Console.WriteLine($"BootLoaderPartNumber {objCtrl.BootLoaderPartNumber(strS)}: {strS}")
+            Console.WriteLine($"BootLoaderVersion {objCtrl.BootLoaderVersion(bytVersion)}: {bytVersion}")
+            Console.WriteLine($"BootLoaderPartNumber {objCtrl.BootLoaderPartNumber(strText)}: {strText}")
             Dim enuMode As clsFilterControllerFunctions.enumBootloaderMode
             Console.WriteLine($"AppMode {objCtrl.AppMode(enuMode)}: {enuMode}")
-            Console.WriteLine($"ApplicationMajorVersion {objCtrl.ApplicationMajorVersion(bytB)}: {bytB}")
-            Console.WriteLine($"ApplicationMinorVersion {objCtrl.ApplicationMinorVersion(bytB)}: {bytB}")
-            Console.WriteLine($"ApplicationPartNumber {objCtrl.ApplicationPartNumber(strS)}: {strS}")
-            Console.WriteLine($"ReadFWFiltDescriptorVersion {objCtrl.ReadFWFiltDescriptorVersion(intI)}: {intI:X4}h")
-            Console.WriteLine($"ReadProtocolGeneration {objCtrl.ReadProtocolGeneration(intI)}: {intI}")
-            Console.WriteLine($"CopyRight {objCtrl.CopyRight(strS)}: {strS}")
+            Console.WriteLine($"ApplicationMajorVersion {objCtrl.ApplicationMajorVersion(bytVersion)}: {bytVersion}")
+            Console.WriteLine($"ApplicationMinorVersion {objCtrl.ApplicationMinorVersion(bytVersion)}: {bytVersion}")
+            Console.WriteLine($"ApplicationPartNumber {objCtrl.ApplicationPartNumber(strText)}: {strText}")
+            Console.WriteLine($"ReadFWFiltDescriptorVersion {objCtrl.ReadFWFiltDescriptorVersion(intValue)}: {intValue:X4}h")
+            Console.WriteLine($"ReadProtocolGeneration {objCtrl.ReadProtocolGeneration(intValue)}: {intValue}")
+            Console.WriteLine($"CopyRight {objCtrl.CopyRight(strText)}: {strText}")
 
             ' Power and voltages
             Console.WriteLine($"SetVCCVoltage(V5_0) {objCtrl.SetVCCVoltage(clsFilterControllerFunctions.enuVCCVoltage.V5_0)}, SetHighBiasVoltage(120) {objCtrl.SetHighBiasVoltage(120)}, SetVCCIOVoltage(3300) {objCtrl.SetVCCIOVoltage(3300)}, PowerEnable(True) {objCtrl.PowerEnable(True)}")
@@ -40,21 +40,21 @@ Module Program
             PrintVolts("GetP3V3Voltage", objCtrl.GetP3V3Voltage(intRaw), intRaw, clsControllerBoard.enumADC.P3V3)
 
             ' Fault status and input port
-            Console.WriteLine($"ReadFaultStatus {objCtrl.ReadFaultStatus(booB)}: faulted = {booB} (latched at power-up)")
-            Console.WriteLine($"ReadFaultStatus {objCtrl.ReadFaultStatus(booB)}: faulted = {booB} (cleared by the read)")
-            Console.WriteLine($"ReadInputPort(PORTD0) {objCtrl.ReadInputPort(clsFilterControllerFunctions.PortPinMap.PORTD0, booB)}: set = {booB}")
+            Console.WriteLine($"ReadFaultStatus {objCtrl.ReadFaultStatus(booValue)}: faulted = {booValue} (latched at power-up)")
+            Console.WriteLine($"ReadFaultStatus {objCtrl.ReadFaultStatus(booValue)}: faulted = {booValue} (cleared by the read)")
+            Console.WriteLine($"ReadInputPort(PORTD0) {objCtrl.ReadInputPort(clsFilterControllerFunctions.PortPinMap.PORTD0, booValue)}: set = {booValue}")
 
             ' Flash blocks and serial number
             Dim bytBlock As Byte() = Enumerable.Range(0, 300).Select(Function(i) CByte(i * 7 And 255)).ToArray()
             Console.WriteLine($"WriteFlashBlock(2080h, 300 bytes) {objCtrl.WriteFlashBlock(&H2080, 300, bytBlock)}")
-            Console.WriteLine($"ReadFlashBlock(2080h, 300) {objCtrl.ReadFlashBlock(&H2080, 300, bytBuf)}: equal = {bytBuf.SequenceEqual(bytBlock)}")
-            Console.WriteLine($"WriteSerialNumber(123456) {objCtrl.WriteSerialNumber(123456)}, ReadSerialNumber {objCtrl.ReadSerialNumber(lngL)}: {lngL}")
+            Console.WriteLine($"ReadFlashBlock(2080h, 300) {objCtrl.ReadFlashBlock(&H2080, 300, bytRead)}: equal = {bytRead.SequenceEqual(bytBlock)}")
+            Console.WriteLine($"WriteSerialNumber(123456) {objCtrl.WriteSerialNumber(123456)}, ReadSerialNumber {objCtrl.ReadSerialNumber(lngSerial)}: {lngSerial}")
 
             ' Carrier EEPROM
             Dim bytEE As Byte() = System.Text.Encoding.ASCII.GetBytes("carrier EEPROM")
             Console.WriteLine($"SetEEPROMWP(True) {objCtrl.SetEEPROMWP(True)}, WriteCarrierEEPROM {objCtrl.WriteCarrierEEPROM(&H100, CByte(bytEE.Length), bytEE)} (refused)")
             Console.WriteLine($"SetEEPROMWP(False) {objCtrl.SetEEPROMWP(False)}, WriteCarrierEEPROM {objCtrl.WriteCarrierEEPROM(&H100, CByte(bytEE.Length), bytEE)}")
-            Console.WriteLine($"ReadCarrierEEPROM(100h) {objCtrl.ReadCarrierEEPROM(&H100, CByte(bytEE.Length), bytBuf)}: {System.Text.Encoding.ASCII.GetString(bytBuf)}")
+            Console.WriteLine($"ReadCarrierEEPROM(100h) {objCtrl.ReadCarrierEEPROM(&H100, CByte(bytEE.Length), bytRead)}: {System.Text.Encoding.ASCII.GetString(bytRead)}")
 
             ' Tune interface, with the tune-interface bytes of a filter descriptor
             Dim objDescriptor As pzFilterDescriptor.clsFilterDescriptor = pzFilterDescriptor.clsFilterDescriptor.CreateTemplate()
@@ -65,7 +65,7 @@ Module Program
             End With
             Dim bytTune As Byte() = objDescriptor.TuneInterfaces.EncodeBytes()
             Console.WriteLine($"SetTuneInterface({BitConverter.ToString(bytTune)}) {objCtrl.SetTuneInterface(bytTune)}")
-            Console.WriteLine($"TuneTuneInterface(1000, 7) {objCtrl.TuneTuneInterface(1000, 7)}, ReadInputPort {objCtrl.ReadInputPort(clsFilterControllerFunctions.PortPinMap.PORTD0, booB)}: tune ready = {booB}")
+            Console.WriteLine($"TuneTuneInterface(1000, 7) {objCtrl.TuneTuneInterface(1000, 7)}, ReadInputPort {objCtrl.ReadInputPort(clsFilterControllerFunctions.PortPinMap.PORTD0, booValue)}: tune ready = {booValue}")
 
             ' Program, verify and compare firmware
             Dim strHex As String = Path.Combine(Path.GetTempPath(), "pzFilterController.Example.hex")
