@@ -62,12 +62,12 @@ Public Class FilterControllerTests
     End Sub
 
     <Theory>
-    <InlineData(clsControllerBoard.enumADC.HIGH_BIAS, 65520, 218.3635)>
+    <InlineData(clsControllerBoard.enumADC.HIGH_BIAS, clsFilterControllerFunctions.MAX_ADC_VALUE, 218.3635)>
     <InlineData(clsControllerBoard.enumADC.P3V3, 32760, 2.5)>
-    <InlineData(clsControllerBoard.enumADC.VCC_IO, 65520, 9.35)>
+    <InlineData(clsControllerBoard.enumADC.VCC_IO, clsFilterControllerFunctions.MAX_ADC_VALUE, 9.35)>
     <InlineData(clsControllerBoard.enumADC.VCC, 16, 0.0022833)>
-    <InlineData(clsControllerBoard.enumADC.VIN, 65520, 20.0234)>
-    <InlineData(99, 65520, 0.0)>
+    <InlineData(clsControllerBoard.enumADC.VIN, clsFilterControllerFunctions.MAX_ADC_VALUE, 20.0234)>
+    <InlineData(99, clsFilterControllerFunctions.MAX_ADC_VALUE, 0.0)>
     Public Sub GetVoltage_DividerArithmetic(ByVal enuADC As clsControllerBoard.enumADC, ByVal intRaw As Integer, ByVal dblVolts As Double)
         Assert.Equal(dblVolts, New clsControllerBoard().GetVoltage(enuADC, intRaw), 4)
     End Sub
