@@ -351,7 +351,7 @@ Public Class clsFilterControllerFunctions
 
             If _objSerialPort.TransmitPacket(MsgCommand.mcReadApplicationMajorVersion, cBuffer) Then
 
-                If _objSerialPort.ReceivePacket(cBuffer, 33) > 0 Then
+                If _objSerialPort.ReceivePacket(cBuffer, MsgCommand.mcReadApplicationMajorVersion) > 0 Then
                     cVersion = cBuffer(0)
                     Return True
                 End If
@@ -397,7 +397,7 @@ Public Class clsFilterControllerFunctions
 
             If _objSerialPort.TransmitPacket(MsgCommand.mcReadApplicationPartNumber, Nothing) Then
 
-                If _objSerialPort.ReceivePacket(cBuffer, 35) > 0 Then
+                If _objSerialPort.ReceivePacket(cBuffer, MsgCommand.mcReadApplicationPartNumber) > 0 Then
 
                     intLength = 16                              ' part numbers need to be 16 chars long
                     If cBuffer.Length < intLength Then
