@@ -64,7 +64,7 @@ namespace CyroVio.CodingTools
 								{
 									throw new AmbiguousMatchException(global::Strings.cs(-1749708157));
 								}
-								dictionary.Add(fieldInfo.Name.ToString(), (TAttribute)fieldInfo.GetCustomAttribute(typeof(TAttribute), inherit: false));
+								dictionary.Add(fieldInfo.Name.ToString(), fieldInfo.GetCustomAttribute(typeof(TAttribute), inherit: false));
 							}
 							else
 							{
@@ -77,8 +77,7 @@ namespace CyroVio.CodingTools
 										{
 											throw new AmbiguousMatchException(global::Strings.cs(-1749708157));
 										}
-										TAttribute tAttribute = (TAttribute)o;
-										dictionary.Add(fieldInfo.Name.ToString(), (Attribute)tAttribute);
+										dictionary.Add(fieldInfo.Name.ToString(), o);
 										break;
 									}
 								}

@@ -93,8 +93,7 @@ namespace CyroVio.CodingTools
             // An exact or derived type match is taken directly, before any converter lookup.
             if (obj is T)
             {
-                var r = (T)obj;
-                result = r;
+                result = (T)obj;
                 return true;
             }
             else

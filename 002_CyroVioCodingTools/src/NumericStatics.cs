@@ -23,9 +23,7 @@ namespace CyroVio.CodingTools
                 }
 
             // Throws FormatException for non-binary digits and OverflowException above 64 bits.
-            var binaryNumber = Convert.ToUInt64(specProcessedText.ToString(), 2);
-
-            return binaryNumber;
+            return Convert.ToUInt64(specProcessedText.ToString(), 2);
         }
 
         #region ToDoubles
