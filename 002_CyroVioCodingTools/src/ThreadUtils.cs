@@ -20,7 +20,7 @@ namespace CyroVio.CodingTools
         /// Microseconds per Stopwatch tick: 1E+06 over Frequency; at a 10 MHz frequency each tick
         /// is 0.1 µs.
         /// </summary>
-        private static readonly double NanoSecondsPerTick = 1E+06 / Stopwatch.Frequency;
+        private static readonly double MicrosecondsPerTick = 1E+06 / Stopwatch.Frequency;
         private static bool? isUnitTest;
         private static bool? isConsoleAppValue;
         #endregion
@@ -125,7 +125,7 @@ namespace CyroVio.CodingTools
             Stopwatch stopwatch = Stopwatch.StartNew();
             while (totalMicroseconds < microseconds)
             {
-                totalMicroseconds = Convert.ToUInt64((stopwatch.ElapsedTicks * NanoSecondsPerTick));
+                totalMicroseconds = Convert.ToUInt64((stopwatch.ElapsedTicks * MicrosecondsPerTick));
             }
 
             stopwatch.Stop();
