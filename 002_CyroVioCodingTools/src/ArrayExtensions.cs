@@ -12,13 +12,13 @@ namespace CyroVio.CodingTools
 				// an empty array.
 				throw new ArgumentNullException(global::Strings.cs(-1749708108));
 			}
-			double[] array = new double[value.Length];
+			double[] doubles = new double[value.Length];
 			for (int i = 0; i < value.Length; i++)
 			{
 				// Each float widens to double with no loss of value.
-				array[i] = value[i];
+				doubles[i] = value[i];
 			}
-			return array;
+			return doubles;
 		}
 	}
 }

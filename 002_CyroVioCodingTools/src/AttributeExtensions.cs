@@ -45,9 +45,9 @@ namespace CyroVio.CodingTools
 								{
 									throw new AmbiguousMatchException(global::Strings.cs(-1749708157));
 								}
-								if (fieldInfo.GetCustomAttribute(typeof(TAttribute), inherit: false) is TAttribute val)
+								if (fieldInfo.GetCustomAttribute(typeof(TAttribute), inherit: false) is TAttribute attribute)
 								{
-									dictionary.Add(fieldInfo.Name.ToString(), val);
+									dictionary.Add(fieldInfo.Name.ToString(), attribute);
 								}
 								else if (fieldInfo.GetCustomAttribute(typeof(DescriptionAttribute), inherit: false) is DescriptionAttribute descriptionAttribute)
 								{
@@ -69,15 +69,15 @@ namespace CyroVio.CodingTools
 							else
 							{
 								IEnumerable<Attribute> customAttributes = fieldInfo.GetCustomAttributes();
-								foreach (Attribute o in customAttributes)
+								foreach (Attribute customAttribute in customAttributes)
 								{
-									if (o is TAttribute)
+									if (customAttribute is TAttribute)
 									{
 										if (dictionary.ContainsKey(fieldInfo.Name.ToString()))
 										{
 											throw new AmbiguousMatchException(global::Strings.cs(-1749708157));
 										}
-										dictionary.Add(fieldInfo.Name.ToString(), o);
+										dictionary.Add(fieldInfo.Name.ToString(), customAttribute);
 										break;
 									}
 								}

@@ -101,12 +101,12 @@ namespace CyroVio.CodingTools
         {
             // A null argument also fails this type test and throws ArgumentException here, not
             // ArgumentNullException.
-            if (!(obj is FriendlyNameWrapper<TEnum> val))
+            if (!(obj is FriendlyNameWrapper<TEnum> wrapper))
             {
                 throw new ArgumentException("Object is not a FriendlyNameWrapper.", nameof(obj));
             }
 
-            return CompareTo(val);
+            return CompareTo(wrapper);
         }
 
         /// <summary>
@@ -121,7 +121,7 @@ namespace CyroVio.CodingTools
         /// </summary>
         /// <param name="obj">FriendlyNameWrapper to compare for equality.</param>
         /// <returns>Returns true if objects are equal.</returns>
-        public override bool Equals(object obj) => this == obj || (obj is FriendlyNameWrapper<TEnum> new_obj && Equals(new_obj));
+        public override bool Equals(object obj) => this == obj || (obj is FriendlyNameWrapper<TEnum> wrapper && Equals(wrapper));
 
         public override int GetHashCode()
         {

@@ -56,22 +56,22 @@ public static class NumericHelper
 		// hex value.
 		if (expression.StartsWith(Strings.cs(-1749708122), StringComparison.OrdinalIgnoreCase))
 		{
-			if (long.TryParse(expression.Substring(2), NumberStyles.AllowHexSpecifier, CultureInfo.CurrentCulture, out var result2))
+			if (long.TryParse(expression.Substring(2), NumberStyles.AllowHexSpecifier, CultureInfo.CurrentCulture, out var hexValue))
 			{
-				return result2;
+				return hexValue;
 			}
 		}
-		else if (expression.StartsWith(Strings.cs(-1749708113), StringComparison.OrdinalIgnoreCase) && long.TryParse(expression.Substring(2), NumberStyles.AllowHexSpecifier, CultureInfo.CurrentCulture, out var result))
+		else if (expression.StartsWith(Strings.cs(-1749708113), StringComparison.OrdinalIgnoreCase) && long.TryParse(expression.Substring(2), NumberStyles.AllowHexSpecifier, CultureInfo.CurrentCulture, out var hexValue))
 		{
-			return result;
+			return hexValue;
 		}
 		// Tries ever shorter leading substrings until one parses, so "12abc" yields 12; if no
 		// prefix parses, the result is 0.
 		for (int i = expression.Length; i > 0; i--)
 		{
-			if (double.TryParse(expression.Substring(0, i), out var result3))
+			if (double.TryParse(expression.Substring(0, i), out var leadingValue))
 			{
-				return result3;
+				return leadingValue;
 			}
 		}
 		return 0.0;
@@ -83,20 +83,20 @@ public static class NumericHelper
 		{
 			return 0.0;
 		}
-		if (double.TryParse(expression.ToString(), out var result))
+		if (double.TryParse(expression.ToString(), out var number))
 		{
-			return result;
+			return number;
 		}
-		if (bool.TryParse(expression.ToString(), out var result2))
+		if (bool.TryParse(expression.ToString(), out var boolean))
 		{
 			// True maps to -1 and false to 0, not to 1 and 0.
-			return result2 ? (-1) : 0;
+			return boolean ? (-1) : 0;
 		}
-		if (DateTime.TryParse(expression.ToString(), out var result3))
+		if (DateTime.TryParse(expression.ToString(), out var date))
 		{
 			// Only the day of the month is returned, so any parsable date yields a value from 1 to
 			// 31.
-			return result3.Day;
+			return date.Day;
 		}
 		return 0.0;
 	}
@@ -104,9 +104,9 @@ public static class NumericHelper
 	public static int Val(char expression)
 	{
 		// Only a single digit character parses; any other character, including '-', gives 0.
-		if (int.TryParse(expression.ToString(), out var result))
+		if (int.TryParse(expression.ToString(), out var digit))
 		{
-			return result;
+			return digit;
 		}
 		return 0;
 	}
