@@ -83,8 +83,7 @@ namespace CyroVio.CodingTools
             // row order.
             foreach (DataRow row in dataTable.Rows)
             {
-                TResult item = selector((TDataRow)row);
-                result.Add(item);
+                result.Add(selector((TDataRow)row));
             }
 
             return result.AsReadOnly();
