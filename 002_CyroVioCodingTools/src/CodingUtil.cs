@@ -121,11 +121,11 @@ namespace CyroVio.CodingTools
             // Only "True" or "False", in any case, pass bool.TryParse; numbers are tried next.
             if (!bool.TryParse(
                 value,
-                out bool fRes))
+                out bool parsedBoolean))
             {
                 if (!long.TryParse(
                     value,
-                    out long lRes))
+                    out long parsedNumber))
                 {
                     return
                         null;
@@ -135,13 +135,13 @@ namespace CyroVio.CodingTools
                     // Any nonzero integer gives true and zero gives false, so "2" and "-1" are
                     // both true.
                     return
-                        Convert.ToBoolean(lRes);
+                        Convert.ToBoolean(parsedNumber);
                 }
             }
             else
             {
                 return
-                    fRes;
+                    parsedBoolean;
             }
         }
 
