@@ -11,11 +11,11 @@ using Xunit;
 
 namespace CyroVio.CodingTools.Tests
 {
-    /// <summary>One test per job T1..T20, through the calls a caller makes.</summary>
+    /// <summary>One test per area of the library, through the calls a caller makes.</summary>
     public class JobTests
     {
         [Fact]
-        public void T1_HexTextFormatsAndParses()
+        public void HexTextFormatsAndParses()
         {
             Assert.Equal("0x34", 0x1234L.ToHex(8, 2));
             Assert.Equal("0x00FF", 255L.ToHex(4));
@@ -29,7 +29,7 @@ namespace CyroVio.CodingTools.Tests
         }
 
         [Fact]
-        public void T2_HexBitsAndMasks()
+        public void HexBitsAndMasks()
         {
             Assert.Equal(new[] { false, true, false, true }, HexUtil.Hex2Bits("A"));
             Assert.Equal("A", HexUtil.Bits2Hex(new[] { false, true, false, true }));
@@ -46,7 +46,7 @@ namespace CyroVio.CodingTools.Tests
         }
 
         [Fact]
-        public void T3_HexAndByteArrays()
+        public void HexAndByteArrays()
         {
             Assert.Equal(new byte[] { 0xA0, 0x02, 0x01 }, HexUtil.GetBytesFromHex("0x0102A0"));
             Assert.Empty(HexUtil.GetBytesFromHex("xyz"));
@@ -61,13 +61,13 @@ namespace CyroVio.CodingTools.Tests
         [InlineData(HexSpacing.Between4Nibbles, "0504 0302 01")]
         [InlineData(HexSpacing.Between8Nibbles, "05040302 01")]
         [InlineData(HexSpacing.Between16Nibbles, "0504030201")]
-        public void T3_HexSpacingGroupsDigits(HexSpacing spacing, string expected)
+        public void HexSpacingGroupsDigits(HexSpacing spacing, string expected)
         {
             Assert.Equal(expected, spacing.GetValueString(new byte[] { 1, 2, 3, 4, 5 }));
         }
 
         [Fact]
-        public void T4_VisualBasicStyleConversions()
+        public void VisualBasicStyleConversions()
         {
             Assert.Equal(12.5, Conversion.Val("12.5abc"));
             Assert.Equal(-2, Conversion.Fix(-2.7));
@@ -88,7 +88,7 @@ namespace CyroVio.CodingTools.Tests
         }
 
         [Fact]
-        public void T5_BitGetAndSet()
+        public void BitGetAndSet()
         {
             Assert.Equal(new[] { true, false, true, false, false, false, false, false }, BitConversion.GetBits((byte)5));
             Assert.Equal((ushort)0x1234, BitConversion.ToUInt16(BitConversion.GetBits((ushort)0x1234)));
@@ -102,7 +102,7 @@ namespace CyroVio.CodingTools.Tests
         }
 
         [Fact]
-        public void T6_BitFieldsShiftsWords()
+        public void BitFieldsShiftsWords()
         {
             Assert.Equal(12, BitMethods.BitReverse(3, 4));
             Assert.Equal(0xFF0, BitMethods.GenerateMaskInt(4, 8));
@@ -120,7 +120,7 @@ namespace CyroVio.CodingTools.Tests
         }
 
         [Fact]
-        public void T7_BytewiseOperations()
+        public void BytewiseOperations()
         {
             var a = new byte[] { 0xF0, 0x0F };
             var b = new List<byte> { 0x3C, 0xFF };
@@ -134,7 +134,7 @@ namespace CyroVio.CodingTools.Tests
         }
 
         [Fact]
-        public void T8_BytesAndPrimitives()
+        public void BytesAndPrimitives()
         {
             Assert.Equal(513, ByteConversion.ToInt32(new byte[] { 1, 2, 0, 0 }));
             Assert.Equal((ushort)0x1234, ByteConversion.ToUInt16(new byte[] { 0x34, 0x12 }));
@@ -149,7 +149,7 @@ namespace CyroVio.CodingTools.Tests
         }
 
         [Fact]
-        public void T9_BitRangesInByteArrays()
+        public void BitRangesInByteArrays()
         {
             Assert.Equal(new byte[] { 0x23 }, ByteConversion.GetSubsetBytes(new byte[] { 0x34, 0x12 }, 4, 8));
             Assert.Equal(new byte[] { 0xF0, 0x00 }, ByteConversion.SetSubsetBytes(new byte[] { 0x0F }, new byte[] { 0, 0 }, 4, 4));
@@ -161,7 +161,7 @@ namespace CyroVio.CodingTools.Tests
         }
 
         [Fact]
-        public void T10_FixedPointNumbers()
+        public void FixedPointNumbers()
         {
             var q = new FixedPoint(4, 4, 2.5m, true, OverflowOption.Exception);
             Assert.Equal(new byte[] { 0x28 }, q.GetBytes());
@@ -179,7 +179,7 @@ namespace CyroVio.CodingTools.Tests
         }
 
         [Fact]
-        public void T11_DataTypeDescriptors()
+        public void DataTypeDescriptors()
         {
             Assert.Equal("short", DataType.Int16.TypeName());
             Assert.Equal(2, DataType.Int16.Size());
@@ -195,7 +195,7 @@ namespace CyroVio.CodingTools.Tests
         }
 
         [Fact]
-        public void T12_EnumAttributesAndNames()
+        public void EnumAttributesAndNames()
         {
             Assert.Equal("Case Sensitive", StringMatchCriteria.CaseSensitive.FriendlyName());
             Assert.Equal("Last", ElementSelection.Last.GetAttribute<DescriptionAttribute>().Description);
@@ -208,7 +208,7 @@ namespace CyroVio.CodingTools.Tests
         }
 
         [Fact]
-        public void T13_FlagEnums()
+        public void FlagEnums()
         {
             Assert.True("{Class|Method}".TryParseFlagEnum(out AttributeTargets flags));
             Assert.Equal(AttributeTargets.Class | AttributeTargets.Method, flags);
@@ -226,7 +226,7 @@ namespace CyroVio.CodingTools.Tests
         }
 
         [Fact]
-        public void T14_FriendlyNameWrappers()
+        public void FriendlyNameWrappers()
         {
             var list = FriendlyNameWrapper<StringMatchCriteria>.CreateList(true);
             Assert.DoesNotContain(list, w => w.Value == StringMatchCriteria.None);
@@ -241,7 +241,7 @@ namespace CyroVio.CodingTools.Tests
         }
 
         [Fact]
-        public void T15_DateFormatsAndDecimals()
+        public void DateFormatsAndDecimals()
         {
             var date = new DateTime(2024, 3, 5, 14, 7, 9);
             Assert.Equal("03/05/2024 02:07:09 PM", date.ToFormattedDate(DateFormat.Standard4DigitYear));
@@ -254,7 +254,7 @@ namespace CyroVio.CodingTools.Tests
         }
 
         [Fact]
-        public void T16_StringUtilities()
+        public void StringUtilities()
         {
             Assert.Equal("Max Value", "MaxValue".Wordify());
             Assert.Equal("foo \u00C4bc", "foo\u00C4bc".Wordify());
@@ -269,7 +269,7 @@ namespace CyroVio.CodingTools.Tests
         }
 
         [Fact]
-        public void T17_SequenceAndDictionaryHelpers()
+        public void SequenceAndDictionaryHelpers()
         {
             Assert.Equal(2, new[] { 1, 2, 3 }.IndexOf(3));
             Assert.Equal((9, 1), new[] { 4, 9, 2 }.MaxAndIndex());
@@ -288,7 +288,7 @@ namespace CyroVio.CodingTools.Tests
         }
 
         [Fact]
-        public void T18_BinaryText()
+        public void BinaryText()
         {
             var f = new NumericBinaryFormatter();
             Assert.Equal("     101", string.Format(f, "{0:b8}", (byte)5));
@@ -302,10 +302,10 @@ namespace CyroVio.CodingTools.Tests
         }
 
         [Fact]
-        public void T19_RuntimeDiagnostics()
+        public void RuntimeDiagnostics()
         {
-            Assert.Equal(nameof(T19_RuntimeDiagnostics), CodingUtil.GetMethodName());
-            Assert.Equal("JobTests.T19_RuntimeDiagnostics", CodingUtil.GetClassAndMethodName());
+            Assert.Equal(nameof(RuntimeDiagnostics), CodingUtil.GetMethodName());
+            Assert.Equal("JobTests.RuntimeDiagnostics", CodingUtil.GetClassAndMethodName());
             Assert.True(CodingUtil.ToBoolean("2"));
             Assert.Null(CodingUtil.ToBoolean("x"));
             Assert.True(CodingUtil.TryParseBoolean(" TRUE ", true, out bool b) && b);
@@ -318,7 +318,7 @@ namespace CyroVio.CodingTools.Tests
         }
 
         [Fact]
-        public void T20_DataTableHelpers()
+        public void DataTableHelpers()
         {
             var table = new DataTable();
             Assert.True(table.IsEmpty());
