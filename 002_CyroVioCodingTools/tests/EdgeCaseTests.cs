@@ -11,8 +11,8 @@ using Xunit;
 
 namespace CyroVio.CodingTools.Tests
 {
-    /// <summary>The rules, mends and error paths that issue 5 names.</summary>
-    public class MendTests
+    /// <summary>Rules, edge cases and error paths of the helpers.</summary>
+    public class EdgeCaseTests
     {
         public enum Shade
         {

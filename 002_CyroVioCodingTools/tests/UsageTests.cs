@@ -12,7 +12,7 @@ using Xunit;
 namespace CyroVio.CodingTools.Tests
 {
     /// <summary>One test per area of the library, through the calls a caller makes.</summary>
-    public class JobTests
+    public class UsageTests
     {
         [Fact]
         public void HexTextFormatsAndParses()
@@ -305,7 +305,7 @@ namespace CyroVio.CodingTools.Tests
         public void RuntimeDiagnostics()
         {
             Assert.Equal(nameof(RuntimeDiagnostics), CodingUtil.GetMethodName());
-            Assert.Equal("JobTests.RuntimeDiagnostics", CodingUtil.GetClassAndMethodName());
+            Assert.Equal("UsageTests.RuntimeDiagnostics", CodingUtil.GetClassAndMethodName());
             Assert.True(CodingUtil.ToBoolean("2"));
             Assert.Null(CodingUtil.ToBoolean("x"));
             Assert.True(CodingUtil.TryParseBoolean(" TRUE ", true, out bool b) && b);
