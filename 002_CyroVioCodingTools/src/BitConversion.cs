@@ -459,7 +459,7 @@ namespace CyroVio.CodingTools
 				throw new ArgumentOutOfRangeException(nameof(index));
 
 			uint mask = BitConversion.GetUInt32BitValue(index);
-			uint nmask = unchecked(((uint)0xffffffff) ^ (uint)mask);
+			uint nmask = unchecked(0xffffffff ^ mask);
 			value &= nmask;
 			value |= bitValue ? mask : (uint)0;
 
@@ -472,7 +472,7 @@ namespace CyroVio.CodingTools
 				throw new ArgumentOutOfRangeException(nameof(index));
 
 			ulong mask = BitConversion.GetUInt64BitValue(index);
-			ulong nmask = unchecked(((ulong)0xffffffffffffffff) ^ (ulong)mask);
+			ulong nmask = unchecked(0xffffffffffffffff ^ mask);
 			value &= nmask;
 			value |= bitValue ? mask : (ulong)0;
 
