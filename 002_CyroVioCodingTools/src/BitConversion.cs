@@ -142,10 +142,10 @@ namespace CyroVio.CodingTools
 
 			// The range checks run before the sign checks, so a negative bitCount can pass the
 			// first two and fail only at the last one.
-			if (startBitIndex >= value.Length * 8)
+			if (startBitIndex >= value.Length * ByteBitCount)
 				throw new ArgumentOutOfRangeException(nameof(startBitIndex));
 
-			if (startBitIndex + bitCount > value.Length * 8)
+			if (startBitIndex + bitCount > value.Length * ByteBitCount)
 				throw new ArgumentOutOfRangeException(nameof(bitCount));
 
 			if (startBitIndex < 0)
@@ -353,12 +353,12 @@ namespace CyroVio.CodingTools
 
 			// There is no lower bound check; a negative index leads to a negative byte index and
 			// fails on the list access.
-			if (index >= (bytes.Count * 8))
+			if (index >= (bytes.Count * ByteBitCount))
 				throw new ArgumentOutOfRangeException(nameof(index));
 
 			// Bit i is in byte i / 8 at bit position i % 8, LSB first; index 10 is bit 2 of byte
 			// 1.
-			return (bytes[index / 8] & BitConversion.GetByteBitValue(index % 8)) != 0;
+			return (bytes[index / ByteBitCount] & BitConversion.GetByteBitValue(index % ByteBitCount)) != 0;
 		}
 
 		public static bool IsBitTrue(byte value, int index)
@@ -384,7 +384,7 @@ namespace CyroVio.CodingTools
 			if (bytes == null)
 				throw new ArgumentNullException(nameof(bytes));
 
-			if (index >= (bytes.Length * 8))
+			if (index >= (bytes.Length * ByteBitCount))
 				throw new ArgumentOutOfRangeException(nameof(index));
 
 			// get the byte index
@@ -409,7 +409,7 @@ namespace CyroVio.CodingTools
 			if (bytes == null)
 				throw new ArgumentNullException(nameof(bytes));
 
-			if (index >= (bytes.Length * 8))
+			if (index >= (bytes.Length * ByteBitCount))
 				throw new ArgumentOutOfRangeException(nameof(index));
 
 			// The input is cloned so the caller's array is left unchanged.
@@ -484,18 +484,18 @@ namespace CyroVio.CodingTools
 			if (bytes == null)
 				throw new ArgumentNullException(nameof(bytes));
 
-			if (index >= (bytes.Count * 8))
+			if (index >= (bytes.Count * ByteBitCount))
 				throw new ArgumentOutOfRangeException(nameof(index));
 
 			byte[] returnValue = bytes.ToArray();
 
 			// get the value of the bit that will be set in the byte
-			byte bitValue = BitConversion.GetByteBitValue(index % 8);
+			byte bitValue = BitConversion.GetByteBitValue(index % ByteBitCount);
 
 			// NOT the bit value
 			byte bitValueInverse = (byte)(bitValue ^ 0xFF);
 
-			int byteIndex = index / 8;
+			int byteIndex = index / ByteBitCount;
 
 			// set the bit value to 0 first
 			returnValue[byteIndex] &= bitValueInverse;
@@ -592,7 +592,7 @@ namespace CyroVio.CodingTools
 			if (bitIndex < 0)
 				throw new ArgumentOutOfRangeException(nameof(bitIndex));
 
-			return bitIndex / 8;
+			return bitIndex / ByteBitCount;
 		}
 
 		/// <summary>
@@ -606,7 +606,7 @@ namespace CyroVio.CodingTools
 			if (bitIndex < 0)
 				throw new ArgumentOutOfRangeException(nameof(bitIndex));
 
-			return bitIndex % 8;
+			return bitIndex % ByteBitCount;
 		}
 
 		/// <summary>
@@ -621,7 +621,7 @@ namespace CyroVio.CodingTools
 				throw new ArgumentOutOfRangeException(nameof(numberOfBits));
 
 			// The same rounding-up as BitCount2ByteCount; 12 bits gives 2.
-			return numberOfBits / 8 + (numberOfBits % 8 > 0 ? 1 : 0);
+			return numberOfBits / ByteBitCount + (numberOfBits % ByteBitCount > 0 ? 1 : 0);
 		}
 
 		/// <summary>
@@ -631,7 +631,7 @@ namespace CyroVio.CodingTools
 		/// <param name="minNibbles">The minimum number of nibbles that must be present, even if the numberOfBits doesn't require that many.</param>
 		/// <returns></returns>
 		public static int NumberOfNibbles(int numberOfBits, int minNibbles)
-			=> Math.Max(minNibbles, (numberOfBits / 4) + ((numberOfBits % 4) > 0 ? 1 : 0));
+			=> Math.Max(minNibbles, (numberOfBits / NibbleBitCount) + ((numberOfBits % NibbleBitCount) > 0 ? 1 : 0));
 
 		/// <summary>
 		/// Converts the given bits to it's byte representation. If the number of bits is not divisible by 8, the last set of bits are aligned to the right of the bits.
