@@ -9,13 +9,13 @@ namespace CyroVio.CodingTools
         /// For a byte, 255 - value flips every bit, the same as ~value. For example, 15 (0x0F)
         /// becomes 240 (0xF0), and 0 becomes 255.
         /// </summary>
-        public static byte InvertBits(this byte value) => (byte) (255 - value);
+        public static byte InvertBits(this byte value) => (byte) (byte.MaxValue - value);
         /// <summary>
         /// This relies on the unchecked narrowing cast dropping the high bits. For example, -1
         /// gives 256, which casts to 0, and 127 gives 128, which casts to -128. Both match ~value.
         /// In a checked context the cast would throw for negative inputs.
         /// </summary>
-        public static sbyte InvertBits(this sbyte value) => (sbyte) (255 - value);
+        public static sbyte InvertBits(this sbyte value) => (sbyte) (byte.MaxValue - value);
         /// <summary>
         /// The value is split into bytes, each byte is inverted by the IReadOnlyList&lt;byte&gt;
         /// overload, and the bytes are put back together. GetBytes and ToInt16 use the same machine
@@ -811,7 +811,7 @@ namespace CyroVio.CodingTools
             byte[] result = new byte[value.Count];
 
             for(int i = 0; i < value.Count; i++)
-                result[i] = (byte)(255 - value[i]);
+                result[i] = (byte)(byte.MaxValue - value[i]);
 
             return result;
         }
