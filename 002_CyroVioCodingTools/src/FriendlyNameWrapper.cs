@@ -51,8 +51,8 @@ namespace CyroVio.CodingTools
         /// <returns>List converted from T to T</returns>
         protected static IReadOnlyList<S> CreateFriendlyNameListGeneric<S>(bool excludeNone) where S : FriendlyNameWrapper<TEnum>
             => (!excludeNone
-                ? ((IEnumerable)Enum.GetValues(typeof(TEnum))).OfType<TEnum>()
-                : ((IEnumerable)Enum.GetValues(typeof(TEnum))).OfType<TEnum>().Where(a => a.ToString().ToLower() != NoneName.ToLower()))
+                ? Enum.GetValues(typeof(TEnum)).OfType<TEnum>()
+                : Enum.GetValues(typeof(TEnum)).OfType<TEnum>().Where(a => a.ToString().ToLower() != NoneName.ToLower()))
                 .Select(a => (S)typeof(S).GetConstructor(new Type[] { typeof(TEnum) }).Invoke(new object[] { a }))
                 .ToList()
                 .AsReadOnly()

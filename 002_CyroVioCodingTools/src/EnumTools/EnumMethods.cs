@@ -106,7 +106,7 @@ namespace CyroVio.CodingTools.EnumTools
             // A null name throws here when ignoreSpacesInName is true.
             string nameImpl = ignoreSpacesInName ? name.Replace(" ", string.Empty) : name;
             // Only declared names match. Numeric strings and combined flag names return false.
-            return ((IEnumerable<string>)System.Enum.GetNames(typeof(TEnum))).Any(s => string.Equals(nameImpl, s, ignoreCase ? StringComparison.OrdinalIgnoreCase : StringComparison.Ordinal));
+            return System.Enum.GetNames(typeof(TEnum)).Any(s => string.Equals(nameImpl, s, ignoreCase ? StringComparison.OrdinalIgnoreCase : StringComparison.Ordinal));
         }
 
         /// <summary>
