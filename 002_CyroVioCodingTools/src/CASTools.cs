@@ -31,7 +31,7 @@ namespace CyroVio.CodingTools
         private readonly int m_Qn;
         private readonly OverflowOption m_OverflowOption;
         private decimal m_Pow2toQn;
-        private decimal m_Pow2toMQn1;
+        private decimal m_Pow2toMQn;
         private decimal m_MaxValue;
         private decimal m_MinValue;
         private bool m_IsSigned;
@@ -283,8 +283,8 @@ namespace CyroVio.CodingTools
         /// </summary>
         public decimal Pow2toMQn
         {
-            get => m_Pow2toMQn1;
-            private set => m_Pow2toMQn1 = value;
+            get => m_Pow2toMQn;
+            private set => m_Pow2toMQn = value;
         }
 
         /// <summary>
@@ -376,7 +376,7 @@ namespace CyroVio.CodingTools
         /// </summary>
         private decimal IsOverflow(decimal value)
         {
-            decimal maxByteCountVal;
+            decimal quantizedValue;
 
             switch(OverflowOption)
             {
@@ -395,13 +395,13 @@ namespace CyroVio.CodingTools
                 case OverflowOption.Overflow:
                     // Overflow first quantizes the value, so the range test applies to what would
                     // actually be stored.
-                    maxByteCountVal = Math.Round(value * Pow2toQn) * Pow2toMQn;
-                    if(maxByteCountVal > MaxValue || maxByteCountVal < MinValue)
+                    quantizedValue = Math.Round(value * Pow2toQn) * Pow2toMQn;
+                    if(quantizedValue > MaxValue || quantizedValue < MinValue)
                     {
                         // Out-of-range values wrap modulo 2^BitCount on the raw count, into the
                         // type's range (two's complement when signed). For Q4.4 unsigned, 17 gives
                         // raw 272, and 272 % 256 = 16, which is 1.0; signed, 9 gives -7.
-                        var rawCount = (maxByteCountVal * Pow2toQn) % QModuloFactor;
+                        var rawCount = (quantizedValue * Pow2toQn) % QModuloFactor;
                         if(rawCount < 0) rawCount += QModuloFactor;
                         if(IsSigned && rawCount >= QModuloFactor / 2) rawCount -= QModuloFactor;
                         return rawCount * Pow2toMQn;
@@ -463,13 +463,13 @@ namespace CyroVio.CodingTools
             decimal decimalValue;
 
             // Standarize input value
-            ulong tempULong = ByteConversion.ToUInt64(ByteConversion.GetSubsetBytes(value, 0, BitCount));
+            ulong rawBits = ByteConversion.ToUInt64(ByteConversion.GetSubsetBytes(value, 0, BitCount));
 
             if(IsSigned)
             {
                 // For signed instances, the bit at BitCount - 1 is treated as the sign when the
                 // raw integer is rebuilt.
-                decimalValue = (decimal)BitConversion.GetValueFromRaw(tempULong, BitCount - 1);
+                decimalValue = (decimal)BitConversion.GetValueFromRaw(rawBits, BitCount - 1);
             }
             else
             {
