@@ -469,7 +469,7 @@ namespace CyroVio.CodingTools
             {
                 // For signed instances, the bit at BitCount - 1 is treated as the sign when the
                 // raw integer is rebuilt.
-                decimalValue = (decimal)BitConversion.GetValueFromRaw(rawBits, BitCount - 1);
+                decimalValue = BitConversion.GetValueFromRaw(rawBits, BitCount - 1);
             }
             else
             {
@@ -673,9 +673,9 @@ namespace CyroVio.CodingTools
         {
             // The operator handles null on both sides before calling Equals, so null == null is
             // true and only one null is false.
-            if(ReferenceEquals((object)left, null))
+            if(ReferenceEquals(left, null))
             {
-                return ReferenceEquals((object)right, null);
+                return ReferenceEquals(right, null);
             }
 
             return left.Equals(right);
