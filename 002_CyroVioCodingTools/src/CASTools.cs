@@ -62,11 +62,11 @@ namespace CyroVio.CodingTools
             m_OverflowOption = overflowOption;
 
             // Input Value format check.
-            if (BitCount > 64)
+            if (BitCount > BitConversion.LongBitCount)
             {
                 // Anything wider than 64 bits would not fit in the long or ulong that SetValue
                 // converts RawValue into.
-                throw new ArgumentOutOfRangeException(nameof(qM), string.Format(CultureInfo.CurrentCulture, "{0}+{1} cannot be greater than {2}", nameof(qM), nameof(qN), 64));
+                throw new ArgumentOutOfRangeException(nameof(qM), string.Format(CultureInfo.CurrentCulture, "{0}+{1} cannot be greater than {2}", nameof(qM), nameof(qN), BitConversion.LongBitCount));
             }
 
             // Convert to final object properties
