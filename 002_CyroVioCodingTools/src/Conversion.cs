@@ -68,11 +68,11 @@ namespace CyroVio.CodingTools
             {
                 // The decoding uses the ANSI code page of the current culture, so the result for
                 // codes above 127 depends on the culture in effect on the calling thread.
-                Encoding utf8 = Encoding.GetEncoding(CultureInfo.CurrentCulture.TextInfo.ANSICodePage);
+                Encoding encoding = Encoding.GetEncoding(CultureInfo.CurrentCulture.TextInfo.ANSICodePage);
 
                 // A single-byte code page can only decode one byte, so codes below 0 or above 255
                 // are rejected here.
-                if (utf8.IsSingleByte)
+                if (encoding.IsSingleByte)
                 {
                     if (charCode < 0 || charCode > 255)
                     {
@@ -82,7 +82,7 @@ namespace CyroVio.CodingTools
 
                 char[] chars = new char[2];
                 byte[] bytes = new byte[2];
-                Decoder decoder = utf8.GetDecoder();
+                Decoder decoder = encoding.GetDecoder();
                 // Codes 0 to 255 are decoded as one byte; larger and negative codes are split into
                 // a lead byte and a trail byte. Example: 0x8140 gives bytes 0x81 then 0x40.
                 if (charCode >= 0 && charCode <= 255)
@@ -127,7 +127,7 @@ namespace CyroVio.CodingTools
         {
             byte[] bytes;
             Encoding enc;
-            int AscVal;
+            int ascValue;
             // The char's UTF-16 value decides the fast path: anything below 128 is returned
             // unchanged.
             int code = Convert.ToInt32(character);
@@ -152,7 +152,7 @@ namespace CyroVio.CodingTools
                 {
                     byte[] singleByte = new byte[1];
                     enc.GetBytes(characters, 0, 1, singleByte, 0);
-                    AscVal = singleByte[0];
+                    ascValue = singleByte[0];
                 }
                 else
                 {
@@ -161,7 +161,7 @@ namespace CyroVio.CodingTools
                     // result is combined with the lead byte as the high byte.
                     if (enc.GetBytes(characters, 0, 1, bytes, 0) == 1)
                     {
-                        AscVal = bytes[0];
+                        ascValue = bytes[0];
                     }
                     else
                     {
@@ -175,7 +175,7 @@ namespace CyroVio.CodingTools
                             bytes[1] = first;
                         }
 
-                        AscVal = BitConverter.ToInt16(bytes, 0);
+                        ascValue = BitConverter.ToInt16(bytes, 0);
                     }
                 }
             }
@@ -184,7 +184,7 @@ namespace CyroVio.CodingTools
                 throw ex;
             }
 
-            return AscVal;
+            return ascValue;
         }
 
         /// <summary>
