@@ -51,7 +51,7 @@ namespace CyroVio.CodingTools
         {
             // The accepted range spans both a signed 16-bit code and an unsigned one, so -32768
             // through 65535 pass this check; anything outside throws before any encoding work.
-            if (charCode < -32768 || charCode > 65535)
+            if (charCode < short.MinValue || charCode > ushort.MaxValue)
             {
                 throw new ArgumentException(vbStrings.IsOutOfRange("CharCode"));
             }
