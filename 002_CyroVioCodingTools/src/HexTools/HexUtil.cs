@@ -483,8 +483,8 @@ namespace CyroVio.CodingTools.HexTools
                 // two's-complement sign extension requires.
                 if (bits[signBitIndex.Value] == true) hexSign = true;
                 // Size to signed size
-                var minBitLen = NumberOfNibbles(signBitIndex.Value + 1);
-                pBits = new bool[Math.Max(minBitLength, minBitLen * 4)];
+                var minNibbleCount = NumberOfNibbles(signBitIndex.Value + 1);
+                pBits = new bool[Math.Max(minBitLength, minNibbleCount * 4)];
                 // Only the bits up to and including the sign bit are kept. Any higher bits in the
                 // input are replaced by the fill.
                 Array.ConstrainedCopy(bits, 0, pBits, 0, signBitIndex.Value + 1);
