@@ -72,9 +72,9 @@ namespace CyroVio.CodingTools
 
             // Reads exactly 8 bytes from startIndex with no padding, so the input must hold
             // startIndex + 8 bytes.
-            int num = sizeof(long);
-            byte[] destinationArray = new byte[num];
-            bytes.CopyToArray(startIndex, destinationArray, 0, num);
+            int size = sizeof(long);
+            byte[] destinationArray = new byte[size];
+            bytes.CopyToArray(startIndex, destinationArray, 0, size);
             return BitConverter.ToInt64(destinationArray, 0);
         }
 
@@ -109,10 +109,10 @@ namespace CyroVio.CodingTools
             // Number of bytes left after startIndex. Only that many are copied, and the rest of
             // the count-sized result stays 0. For example, 5 bytes with startIndex 3 and count 4
             // copy 2 bytes, then 2 zeros.
-            int val = (bytes.Count - startIndex);
-            byte[] array = new byte[count];
-            bytes.CopyToArray(startIndex, array, 0, Math.Min(count, val));
-            return array;
+            int available = (bytes.Count - startIndex);
+            byte[] result = new byte[count];
+            bytes.CopyToArray(startIndex, result, 0, Math.Min(count, available));
+            return result;
         }
 
         public static ulong ToUInt64(IReadOnlyList<byte> bytes)
@@ -142,9 +142,9 @@ namespace CyroVio.CodingTools
                 return 0uL;
             }
 
-            int num = sizeof(ulong);
-            byte[] destinationArray = new byte[num];
-            bytes.CopyToArray(startIndex, destinationArray, 0, num);
+            int size = sizeof(ulong);
+            byte[] destinationArray = new byte[size];
+            bytes.CopyToArray(startIndex, destinationArray, 0, size);
             return BitConverter.ToUInt64(destinationArray, 0);
         }
 
@@ -176,9 +176,9 @@ namespace CyroVio.CodingTools
                 return 0;
             }
 
-            int num = sizeof(int);
-            byte[] destinationArray = new byte[num];
-            bytes.CopyToArray(startIndex, destinationArray, 0, num);
+            int size = sizeof(int);
+            byte[] destinationArray = new byte[size];
+            bytes.CopyToArray(startIndex, destinationArray, 0, size);
             return BitConverter.ToInt32(destinationArray, 0);
         }
 
@@ -210,9 +210,9 @@ namespace CyroVio.CodingTools
                 return 0u;
             }
 
-            int num = sizeof(uint);
-            byte[] destinationArray = new byte[num];
-            bytes.CopyToArray(startIndex, destinationArray, 0, num);
+            int size = sizeof(uint);
+            byte[] destinationArray = new byte[size];
+            bytes.CopyToArray(startIndex, destinationArray, 0, size);
             return BitConverter.ToUInt32(destinationArray, 0);
         }
 
@@ -244,9 +244,9 @@ namespace CyroVio.CodingTools
                 return 0;
             }
 
-            int num = sizeof(short);
-            byte[] destinationArray = new byte[num];
-            bytes.CopyToArray(startIndex, destinationArray, 0, num);
+            int size = sizeof(short);
+            byte[] destinationArray = new byte[size];
+            bytes.CopyToArray(startIndex, destinationArray, 0, size);
             return BitConverter.ToInt16(destinationArray, 0);
         }
 
@@ -278,9 +278,9 @@ namespace CyroVio.CodingTools
                 return 0;
             }
 
-            int num = sizeof(ushort);
-            byte[] destinationArray = new byte[num];
-            bytes.CopyToArray(startIndex, destinationArray, 0, num);
+            int size = sizeof(ushort);
+            byte[] destinationArray = new byte[size];
+            bytes.CopyToArray(startIndex, destinationArray, 0, size);
             return BitConverter.ToUInt16(destinationArray, 0);
         }
 
@@ -354,10 +354,10 @@ namespace CyroVio.CodingTools
                 Array.ConstrainedCopy(bytes.ToArray(), 0, byteArray, 0, bytes.Count());
             }
 
-            int num = BitConversion.ByteIndex(bitIndex);
+            int byteIndex = BitConversion.ByteIndex(bitIndex);
             int bitByteIndex = BitConversion.ByteBitIndex(bitIndex);
 
-            var currentByte = byteArray[num];
+            var currentByte = byteArray[byteIndex];
             return (currentByte & BitConversion.GetByteBitValue(bitByteIndex)) != 0;
         }
 
@@ -923,10 +923,10 @@ namespace CyroVio.CodingTools
                     return ByteConversion.ToAsciiString(bytes, bytes.Count);
                 case DataType.DateTime:
                     {
-                        long num = ByteConversion.ToInt64(bytes);
+                        long milliseconds = ByteConversion.ToInt64(bytes);
                         // The value is read as signed milliseconds from 1980-01-01; negative
                         // values give earlier dates.
-                        return new DateTime(1980, 1, 1).AddMilliseconds((double)num);
+                        return new DateTime(1980, 1, 1).AddMilliseconds((double)milliseconds);
                     }
                 case DataType.FixedPoint:
                     {
