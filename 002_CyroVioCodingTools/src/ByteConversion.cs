@@ -472,7 +472,7 @@ namespace CyroVio.CodingTools
 
             var numberOfElements = bytes.Count / numberOfBytes;
             var totalElements = numberOfElements;
-            var remainder = (int)(bytes.Count % numberOfBytes);
+            var remainder = (bytes.Count % numberOfBytes);
             if (remainder > 0)
             {
                 numberOfElements++;
@@ -518,7 +518,7 @@ namespace CyroVio.CodingTools
 
             var numberOfElements = bytes.Count / numberOfBytes;
             var totalElements = numberOfElements;
-            var remainder = (int)(bytes.Count % numberOfBytes);
+            var remainder = (bytes.Count % numberOfBytes);
             if (remainder > 0)
             {
                 numberOfElements++;
@@ -590,7 +590,7 @@ namespace CyroVio.CodingTools
             int[] decInt32Bits = decimal.GetBits(dec);
             // Lays out the four GetBits ints little-endian in order: low, mid, high, flags.
             // ToDecimal reads back exactly this layout.
-            return new byte[] { (byte)(decInt32Bits[0]), (byte)(decInt32Bits[0] >> 8), (byte)((int)decInt32Bits[0] >> 16), (byte)((int)decInt32Bits[0] >> 24), (byte)decInt32Bits[1], (byte)((int)decInt32Bits[1] >> 8), (byte)((int)decInt32Bits[1] >> 16), (byte)((int)decInt32Bits[1] >> 24), (byte)(decInt32Bits[2]), (byte)(decInt32Bits[2] >> 8), (byte)((int)decInt32Bits[2] >> 16), (byte)((int)decInt32Bits[2] >> 24), (byte)(decInt32Bits[3]), (byte)((int)decInt32Bits[3] >> 8), (byte)((int)decInt32Bits[3] >> 16), (byte)((int)decInt32Bits[3] >> 24) };
+            return new byte[] { (byte)(decInt32Bits[0]), (byte)(decInt32Bits[0] >> 8), (byte)(decInt32Bits[0] >> 16), (byte)(decInt32Bits[0] >> 24), (byte)decInt32Bits[1], (byte)(decInt32Bits[1] >> 8), (byte)(decInt32Bits[1] >> 16), (byte)(decInt32Bits[1] >> 24), (byte)(decInt32Bits[2]), (byte)(decInt32Bits[2] >> 8), (byte)(decInt32Bits[2] >> 16), (byte)(decInt32Bits[2] >> 24), (byte)(decInt32Bits[3]), (byte)(decInt32Bits[3] >> 8), (byte)(decInt32Bits[3] >> 16), (byte)(decInt32Bits[3] >> 24) };
         }
 
         public static byte[] ConvertToBytes(byte[] array)
@@ -612,7 +612,7 @@ namespace CyroVio.CodingTools
 
             int sizeofType = sizeof(sbyte);
             byte[] ret = new byte[array.Length * sizeofType];
-            for (int i = 0; i < (int)array.Length; i++)
+            for (int i = 0; i < array.Length; i++)
             {
                 // Each sbyte is widened to short and only the first byte of the result is kept. On
                 // a little-endian machine that byte holds the original two's-complement bits, so
@@ -656,7 +656,7 @@ namespace CyroVio.CodingTools
         {
             int sizeofType = sizeof(ushort);
             byte[] ret = new byte[array.Length * sizeofType];
-            for (int i = 0; i < (int)array.Length; i++)
+            for (int i = 0; i < array.Length; i++)
             {
                 Array.ConstrainedCopy(BitConverter.GetBytes(array[i]), 0, ret, i * sizeofType, sizeofType);
             }
@@ -667,7 +667,7 @@ namespace CyroVio.CodingTools
         {
             int sizeofType = sizeof(short);
             byte[] ret = new byte[array.Length * sizeofType];
-            for (int i = 0; i < (int)array.Length; i++)
+            for (int i = 0; i < array.Length; i++)
             {
                 Array.ConstrainedCopy(BitConverter.GetBytes(array[i]), 0, ret, i * sizeofType, sizeofType);
             }
@@ -678,7 +678,7 @@ namespace CyroVio.CodingTools
         {
             int sizeofType = sizeof(int);
             byte[] ret = new byte[array.Length * sizeofType];
-            for (int i = 0; i < (int)array.Length; i++)
+            for (int i = 0; i < array.Length; i++)
             {
                 Array.ConstrainedCopy(BitConverter.GetBytes(array[i]), 0, ret, i * sizeofType, sizeofType);
             }
@@ -689,7 +689,7 @@ namespace CyroVio.CodingTools
         {
             int sizeofType = sizeof(uint);
             byte[] ret = new byte[array.Length * sizeofType];
-            for (int i = 0; i < (int)array.Length; i++)
+            for (int i = 0; i < array.Length; i++)
             {
                 Array.ConstrainedCopy(BitConverter.GetBytes(array[i]), 0, ret, i * sizeofType, sizeofType);
             }
@@ -700,7 +700,7 @@ namespace CyroVio.CodingTools
         {
             int sizeofType = sizeof(long);
             byte[] ret = new byte[array.Length * sizeofType];
-            for (int i = 0; i < (int)array.Length; i++)
+            for (int i = 0; i < array.Length; i++)
             {
                 Array.ConstrainedCopy(BitConverter.GetBytes(array[i]), 0, ret, i * sizeofType, sizeofType);
             }
@@ -711,7 +711,7 @@ namespace CyroVio.CodingTools
         {
             int sizeofType = sizeof(ulong);
             byte[] ret = new byte[array.Length * sizeofType];
-            for (int i = 0; i < (int)array.Length; i++)
+            for (int i = 0; i < array.Length; i++)
             {
                 Array.ConstrainedCopy(BitConverter.GetBytes(array[i]), 0, ret, i * sizeofType, sizeofType);
             }
@@ -926,7 +926,7 @@ namespace CyroVio.CodingTools
                         long milliseconds = ByteConversion.ToInt64(bytes);
                         // The value is read as signed milliseconds from 1980-01-01; negative
                         // values give earlier dates.
-                        return new DateTime(1980, 1, 1).AddMilliseconds((double)milliseconds);
+                        return new DateTime(1980, 1, 1).AddMilliseconds(milliseconds);
                     }
                 case DataType.FixedPoint:
                     {
