@@ -821,7 +821,7 @@ namespace CyroVio.CodingTools
         /// <param name="numberOfBytes"> Number of bytes that represent a value</param>
         public static int ByteCountToBitCount(int numberOfBytes)
         {
-            return numberOfBytes * 8;
+            return numberOfBytes * BitConversion.ByteBitCount;
         }
 
         /// <summary> Computes the value of the signal for the current message being interpreted.  </summary>
@@ -968,7 +968,7 @@ namespace CyroVio.CodingTools
 
             // The whole bit range must lie inside the input; this is the only place a bit range is
             // checked against the input length before extraction.
-            if ((numberOfBits + startBitIndex) > (bytes.Count * 8))
+            if ((numberOfBits + startBitIndex) > (bytes.Count * BitConversion.ByteBitCount))
             {
                 throw new ArgumentOutOfRangeException(nameof(numberOfBits), "The start bit index and number of bits are greater than the number of bits provided in the value byte array.");
             }
@@ -1037,7 +1037,7 @@ namespace CyroVio.CodingTools
             int totalBits = bitStart + numberOfBits;
             for (int i = 0; i < bytes.Count; i++)
             {
-                for (int j = 0; j < 8; j++)
+                for (int j = 0; j < BitConversion.ByteBitCount; j++)
                 {
                     // Every byte of the input is still scanned once the run ends; only bits in
                     // [bitStart, bitStart + numberOfBits) are copied. Bits past the end of the
@@ -1050,7 +1050,7 @@ namespace CyroVio.CodingTools
                         }
 
                         newValueByteBitIndex++;
-                        if (newValueByteBitIndex == 8)
+                        if (newValueByteBitIndex == BitConversion.ByteBitCount)
                         {
                             newValueByteBitIndex = 0;
                             newValueByteIndex++;
@@ -1110,7 +1110,7 @@ namespace CyroVio.CodingTools
 
             // Only the source run is bounds-checked here; a target run that is too long grows the
             // result instead of throwing.
-            if ((newBitValuesBitIndex + numberOfBits) > (newBitValues.Count * 8))
+            if ((newBitValuesBitIndex + numberOfBits) > (newBitValues.Count * BitConversion.ByteBitCount))
             {
                 throw new ArgumentOutOfRangeException("The bit value index and number of bits must be less than the number of bits provided in the new bit value byte array.");
             }
@@ -1119,7 +1119,7 @@ namespace CyroVio.CodingTools
             // If the target run reaches past the end of the original bytes, a zero-padded copy
             // long enough for the run is used instead, so the result can be longer than the
             // original. For example, 3 bytes with start 20 and 8 bits give a 4-byte result.
-            if ((originalBitValuesBitStartIndex + numberOfBits) > (originalBitValues.Count * 8))
+            if ((originalBitValuesBitStartIndex + numberOfBits) > (originalBitValues.Count * BitConversion.ByteBitCount))
             {
                 var temporaryBytes = new byte[BitConversion.BitCount2ByteCount(originalBitValuesBitStartIndex + numberOfBits)];
                 originalBitValues.CopyToArray(0, temporaryBytes, 0, originalBitValues.Count);
@@ -1185,7 +1185,7 @@ namespace CyroVio.CodingTools
                     // the end down to the first set bit. The array grows only as far as needed to
                     // keep every set bit. For example, a 1-byte 0x80 shifted by 1 becomes 2 bytes,
                     // 0x00 0x01.
-                    int numberOfBits = (array.Length * 8) - 1;
+                    int numberOfBits = (array.Length * BitConversion.ByteBitCount) - 1;
                     for (i = newList.Count - 1; i > numberOfBits; i--)
                     {
                         if (newList[i] == true)
