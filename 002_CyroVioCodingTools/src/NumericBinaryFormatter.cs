@@ -178,8 +178,8 @@ namespace CyroVio.CodingTools
         {
             string returnValue;
 
-            if (arg is sbyte x)
-                returnValue = Convert.ToString((byte)x, 2);
+            if (arg is sbyte s8)
+                returnValue = Convert.ToString((byte)s8, 2);
             else if (arg is byte u8) returnValue = Convert.ToString(u8, 2);
             else if (arg is short s16) returnValue = Convert.ToString(s16, 2);
             else if (arg is ushort u16) returnValue = Convert.ToString(u16, 2);
