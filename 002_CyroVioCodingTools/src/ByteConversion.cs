@@ -72,9 +72,9 @@ namespace CyroVio.CodingTools
 
             // Reads exactly 8 bytes from startIndex with no padding, so the input must hold
             // startIndex + 8 bytes.
-            int num = sizeof(long);
-            byte[] destinationArray = new byte[num];
-            bytes.CopyToArray(startIndex, destinationArray, 0, num);
+            int size = sizeof(long);
+            byte[] destinationArray = new byte[size];
+            bytes.CopyToArray(startIndex, destinationArray, 0, size);
             return BitConverter.ToInt64(destinationArray, 0);
         }
 
@@ -109,10 +109,10 @@ namespace CyroVio.CodingTools
             // Number of bytes left after startIndex. Only that many are copied, and the rest of
             // the count-sized result stays 0. For example, 5 bytes with startIndex 3 and count 4
             // copy 2 bytes, then 2 zeros.
-            int val = (bytes.Count - startIndex);
-            byte[] array = new byte[count];
-            bytes.CopyToArray(startIndex, array, 0, Math.Min(count, val));
-            return array;
+            int available = (bytes.Count - startIndex);
+            byte[] result = new byte[count];
+            bytes.CopyToArray(startIndex, result, 0, Math.Min(count, available));
+            return result;
         }
 
         public static ulong ToUInt64(IReadOnlyList<byte> bytes)
@@ -142,9 +142,9 @@ namespace CyroVio.CodingTools
                 return 0uL;
             }
 
-            int num = sizeof(ulong);
-            byte[] destinationArray = new byte[num];
-            bytes.CopyToArray(startIndex, destinationArray, 0, num);
+            int size = sizeof(ulong);
+            byte[] destinationArray = new byte[size];
+            bytes.CopyToArray(startIndex, destinationArray, 0, size);
             return BitConverter.ToUInt64(destinationArray, 0);
         }
 
@@ -176,9 +176,9 @@ namespace CyroVio.CodingTools
                 return 0;
             }
 
-            int num = sizeof(int);
-            byte[] destinationArray = new byte[num];
-            bytes.CopyToArray(startIndex, destinationArray, 0, num);
+            int size = sizeof(int);
+            byte[] destinationArray = new byte[size];
+            bytes.CopyToArray(startIndex, destinationArray, 0, size);
             return BitConverter.ToInt32(destinationArray, 0);
         }
 
@@ -210,9 +210,9 @@ namespace CyroVio.CodingTools
                 return 0u;
             }
 
-            int num = sizeof(uint);
-            byte[] destinationArray = new byte[num];
-            bytes.CopyToArray(startIndex, destinationArray, 0, num);
+            int size = sizeof(uint);
+            byte[] destinationArray = new byte[size];
+            bytes.CopyToArray(startIndex, destinationArray, 0, size);
             return BitConverter.ToUInt32(destinationArray, 0);
         }
 
@@ -244,9 +244,9 @@ namespace CyroVio.CodingTools
                 return 0;
             }
 
-            int num = sizeof(short);
-            byte[] destinationArray = new byte[num];
-            bytes.CopyToArray(startIndex, destinationArray, 0, num);
+            int size = sizeof(short);
+            byte[] destinationArray = new byte[size];
+            bytes.CopyToArray(startIndex, destinationArray, 0, size);
             return BitConverter.ToInt16(destinationArray, 0);
         }
 
@@ -278,9 +278,9 @@ namespace CyroVio.CodingTools
                 return 0;
             }
 
-            int num = sizeof(ushort);
-            byte[] destinationArray = new byte[num];
-            bytes.CopyToArray(startIndex, destinationArray, 0, num);
+            int size = sizeof(ushort);
+            byte[] destinationArray = new byte[size];
+            bytes.CopyToArray(startIndex, destinationArray, 0, size);
             return BitConverter.ToUInt16(destinationArray, 0);
         }
 
@@ -354,10 +354,10 @@ namespace CyroVio.CodingTools
                 Array.ConstrainedCopy(bytes.ToArray(), 0, byteArray, 0, bytes.Count());
             }
 
-            int num = BitConversion.ByteIndex(bitIndex);
+            int byteIndex = BitConversion.ByteIndex(bitIndex);
             int bitByteIndex = BitConversion.ByteBitIndex(bitIndex);
 
-            var currentByte = byteArray[num];
+            var currentByte = byteArray[byteIndex];
             return (currentByte & BitConversion.GetByteBitValue(bitByteIndex)) != 0;
         }
 
@@ -472,7 +472,7 @@ namespace CyroVio.CodingTools
 
             var numberOfElements = bytes.Count / numberOfBytes;
             var totalElements = numberOfElements;
-            var remainder = (int)(bytes.Count % numberOfBytes);
+            var remainder = (bytes.Count % numberOfBytes);
             if (remainder > 0)
             {
                 numberOfElements++;
@@ -518,7 +518,7 @@ namespace CyroVio.CodingTools
 
             var numberOfElements = bytes.Count / numberOfBytes;
             var totalElements = numberOfElements;
-            var remainder = (int)(bytes.Count % numberOfBytes);
+            var remainder = (bytes.Count % numberOfBytes);
             if (remainder > 0)
             {
                 numberOfElements++;
@@ -590,7 +590,7 @@ namespace CyroVio.CodingTools
             int[] decInt32Bits = decimal.GetBits(dec);
             // Lays out the four GetBits ints little-endian in order: low, mid, high, flags.
             // ToDecimal reads back exactly this layout.
-            return new byte[] { (byte)(decInt32Bits[0]), (byte)(decInt32Bits[0] >> 8), (byte)((int)decInt32Bits[0] >> 16), (byte)((int)decInt32Bits[0] >> 24), (byte)decInt32Bits[1], (byte)((int)decInt32Bits[1] >> 8), (byte)((int)decInt32Bits[1] >> 16), (byte)((int)decInt32Bits[1] >> 24), (byte)(decInt32Bits[2]), (byte)(decInt32Bits[2] >> 8), (byte)((int)decInt32Bits[2] >> 16), (byte)((int)decInt32Bits[2] >> 24), (byte)(decInt32Bits[3]), (byte)((int)decInt32Bits[3] >> 8), (byte)((int)decInt32Bits[3] >> 16), (byte)((int)decInt32Bits[3] >> 24) };
+            return new byte[] { (byte)(decInt32Bits[0]), (byte)(decInt32Bits[0] >> 8), (byte)(decInt32Bits[0] >> 16), (byte)(decInt32Bits[0] >> 24), (byte)decInt32Bits[1], (byte)(decInt32Bits[1] >> 8), (byte)(decInt32Bits[1] >> 16), (byte)(decInt32Bits[1] >> 24), (byte)(decInt32Bits[2]), (byte)(decInt32Bits[2] >> 8), (byte)(decInt32Bits[2] >> 16), (byte)(decInt32Bits[2] >> 24), (byte)(decInt32Bits[3]), (byte)(decInt32Bits[3] >> 8), (byte)(decInt32Bits[3] >> 16), (byte)(decInt32Bits[3] >> 24) };
         }
 
         public static byte[] ConvertToBytes(byte[] array)
@@ -612,7 +612,7 @@ namespace CyroVio.CodingTools
 
             int sizeofType = sizeof(sbyte);
             byte[] ret = new byte[array.Length * sizeofType];
-            for (int i = 0; i < (int)array.Length; i++)
+            for (int i = 0; i < array.Length; i++)
             {
                 // Each sbyte is widened to short and only the first byte of the result is kept. On
                 // a little-endian machine that byte holds the original two's-complement bits, so
@@ -656,7 +656,7 @@ namespace CyroVio.CodingTools
         {
             int sizeofType = sizeof(ushort);
             byte[] ret = new byte[array.Length * sizeofType];
-            for (int i = 0; i < (int)array.Length; i++)
+            for (int i = 0; i < array.Length; i++)
             {
                 Array.ConstrainedCopy(BitConverter.GetBytes(array[i]), 0, ret, i * sizeofType, sizeofType);
             }
@@ -667,7 +667,7 @@ namespace CyroVio.CodingTools
         {
             int sizeofType = sizeof(short);
             byte[] ret = new byte[array.Length * sizeofType];
-            for (int i = 0; i < (int)array.Length; i++)
+            for (int i = 0; i < array.Length; i++)
             {
                 Array.ConstrainedCopy(BitConverter.GetBytes(array[i]), 0, ret, i * sizeofType, sizeofType);
             }
@@ -678,7 +678,7 @@ namespace CyroVio.CodingTools
         {
             int sizeofType = sizeof(int);
             byte[] ret = new byte[array.Length * sizeofType];
-            for (int i = 0; i < (int)array.Length; i++)
+            for (int i = 0; i < array.Length; i++)
             {
                 Array.ConstrainedCopy(BitConverter.GetBytes(array[i]), 0, ret, i * sizeofType, sizeofType);
             }
@@ -689,7 +689,7 @@ namespace CyroVio.CodingTools
         {
             int sizeofType = sizeof(uint);
             byte[] ret = new byte[array.Length * sizeofType];
-            for (int i = 0; i < (int)array.Length; i++)
+            for (int i = 0; i < array.Length; i++)
             {
                 Array.ConstrainedCopy(BitConverter.GetBytes(array[i]), 0, ret, i * sizeofType, sizeofType);
             }
@@ -700,7 +700,7 @@ namespace CyroVio.CodingTools
         {
             int sizeofType = sizeof(long);
             byte[] ret = new byte[array.Length * sizeofType];
-            for (int i = 0; i < (int)array.Length; i++)
+            for (int i = 0; i < array.Length; i++)
             {
                 Array.ConstrainedCopy(BitConverter.GetBytes(array[i]), 0, ret, i * sizeofType, sizeofType);
             }
@@ -711,7 +711,7 @@ namespace CyroVio.CodingTools
         {
             int sizeofType = sizeof(ulong);
             byte[] ret = new byte[array.Length * sizeofType];
-            for (int i = 0; i < (int)array.Length; i++)
+            for (int i = 0; i < array.Length; i++)
             {
                 Array.ConstrainedCopy(BitConverter.GetBytes(array[i]), 0, ret, i * sizeofType, sizeofType);
             }
@@ -821,7 +821,7 @@ namespace CyroVio.CodingTools
         /// <param name="numberOfBytes"> Number of bytes that represent a value</param>
         public static int ByteCountToBitCount(int numberOfBytes)
         {
-            return numberOfBytes * 8;
+            return numberOfBytes * BitConversion.ByteBitCount;
         }
 
         /// <summary> Computes the value of the signal for the current message being interpreted.  </summary>
@@ -923,10 +923,10 @@ namespace CyroVio.CodingTools
                     return ByteConversion.ToAsciiString(bytes, bytes.Count);
                 case DataType.DateTime:
                     {
-                        long num = ByteConversion.ToInt64(bytes);
+                        long milliseconds = ByteConversion.ToInt64(bytes);
                         // The value is read as signed milliseconds from 1980-01-01; negative
                         // values give earlier dates.
-                        return new DateTime(1980, 1, 1).AddMilliseconds((double)num);
+                        return new DateTime(1980, 1, 1).AddMilliseconds(milliseconds);
                     }
                 case DataType.FixedPoint:
                     {
@@ -968,7 +968,7 @@ namespace CyroVio.CodingTools
 
             // The whole bit range must lie inside the input; this is the only place a bit range is
             // checked against the input length before extraction.
-            if ((numberOfBits + startBitIndex) > (bytes.Count * 8))
+            if ((numberOfBits + startBitIndex) > (bytes.Count * BitConversion.ByteBitCount))
             {
                 throw new ArgumentOutOfRangeException(nameof(numberOfBits), "The start bit index and number of bits are greater than the number of bits provided in the value byte array.");
             }
@@ -1037,7 +1037,7 @@ namespace CyroVio.CodingTools
             int totalBits = bitStart + numberOfBits;
             for (int i = 0; i < bytes.Count; i++)
             {
-                for (int j = 0; j < 8; j++)
+                for (int j = 0; j < BitConversion.ByteBitCount; j++)
                 {
                     // Every byte of the input is still scanned once the run ends; only bits in
                     // [bitStart, bitStart + numberOfBits) are copied. Bits past the end of the
@@ -1050,7 +1050,7 @@ namespace CyroVio.CodingTools
                         }
 
                         newValueByteBitIndex++;
-                        if (newValueByteBitIndex == 8)
+                        if (newValueByteBitIndex == BitConversion.ByteBitCount)
                         {
                             newValueByteBitIndex = 0;
                             newValueByteIndex++;
@@ -1110,7 +1110,7 @@ namespace CyroVio.CodingTools
 
             // Only the source run is bounds-checked here; a target run that is too long grows the
             // result instead of throwing.
-            if ((newBitValuesBitIndex + numberOfBits) > (newBitValues.Count * 8))
+            if ((newBitValuesBitIndex + numberOfBits) > (newBitValues.Count * BitConversion.ByteBitCount))
             {
                 throw new ArgumentOutOfRangeException("The bit value index and number of bits must be less than the number of bits provided in the new bit value byte array.");
             }
@@ -1119,7 +1119,7 @@ namespace CyroVio.CodingTools
             // If the target run reaches past the end of the original bytes, a zero-padded copy
             // long enough for the run is used instead, so the result can be longer than the
             // original. For example, 3 bytes with start 20 and 8 bits give a 4-byte result.
-            if ((originalBitValuesBitStartIndex + numberOfBits) > (originalBitValues.Count * 8))
+            if ((originalBitValuesBitStartIndex + numberOfBits) > (originalBitValues.Count * BitConversion.ByteBitCount))
             {
                 var temporaryBytes = new byte[BitConversion.BitCount2ByteCount(originalBitValuesBitStartIndex + numberOfBits)];
                 originalBitValues.CopyToArray(0, temporaryBytes, 0, originalBitValues.Count);
@@ -1185,7 +1185,7 @@ namespace CyroVio.CodingTools
                     // the end down to the first set bit. The array grows only as far as needed to
                     // keep every set bit. For example, a 1-byte 0x80 shifted by 1 becomes 2 bytes,
                     // 0x00 0x01.
-                    int numberOfBits = (array.Length * 8) - 1;
+                    int numberOfBits = (array.Length * BitConversion.ByteBitCount) - 1;
                     for (i = newList.Count - 1; i > numberOfBits; i--)
                     {
                         if (newList[i] == true)

@@ -1,129 +1,190 @@
 using System;
+using System.Collections;
 using System.Collections.Generic;
 using System.Linq;
-using System.Reflection;
-using CyroVio.SelvaRel;
+using static CyroVio.CodingTools.FriendlyNameWrapperExtensions;
 
 namespace CyroVio.CodingTools
 {
     /// <summary>
-    /// This static class allows sorting by value or friendly name. Useful for binding combo boxes.
+    /// Wraps an enum value with its display name so it can be shown in lists, sorted, compared and
+    /// converted implicitly to and from the enum. Null instances sort before any non-null instance.
     /// </summary>
-    public static class FriendlyNameWrapperComparers
+    public class FriendlyNameWrapper<TEnum> : IComparable<FriendlyNameWrapper<TEnum>>, IComparable, IEquatable<FriendlyNameWrapper<TEnum>> where TEnum : Enum
     {
-        /// <summary>
-        /// Compares <see cref="FriendlyNameWrapper{T}"/> items by friendly name.
-        /// </summary>
-        /// <typeparam name="T">Enum whose instances will be comparing by friendly name.</typeparam>
-        public class FriendlyNameComparer<T> : Comparer<FriendlyNameWrapper<T>> where T : System.Enum
+        public FriendlyNameWrapper(TEnum enumValue)
         {
-            /// <inheritdoc/>
-            public override int Compare(FriendlyNameWrapper<T> x, FriendlyNameWrapper<T> y) => x.FriendlyName.CompareTo(y.FriendlyName);
+            Value = enumValue;
+            // The name is computed once here. Equality, hashing and ordering all use the stored
+            // name, so both properties must stay unchanged after construction.
+            FriendlyName = enumValue.FriendlyName();
+        }
+
+        #region Public Properties
+        public TEnum Value { get; private set; }
+
+        public string FriendlyName { get; private set; }
+        #endregion
+
+        #region Public Methods
+
+        public override string ToString() => FriendlyName;
+
+        /// <summary>
+        /// Returns a list of FriendlyNameWrapper enums
+        /// </summary>
+        /// <param name="excludeNone">if true, skips NoneName value</param>
+        /// <returns></returns>
+        public static IReadOnlyList<FriendlyNameWrapper<TEnum>> CreateList(bool excludeNone)
+        {
+            // Passes this exact type as S, so each item is a plain wrapper even when called from a
+            // derived type.
+            return CreateFriendlyNameListGeneric<FriendlyNameWrapper<TEnum>>(excludeNone);
         }
 
         /// <summary>
-        /// Compares <see cref="FriendlyNameWrapper{T}"/> items by value's name.
+        /// Enter the type to be disclosed as the return type T converted from T
+        /// Enter the enum to be converted as type Tenum
         /// </summary>
-        /// <typeparam name="T">Enum whose instances will be comparing by value's name.</typeparam>
-        public class NameComparer<T> : Comparer<FriendlyNameWrapper<T>> where T : System.Enum
+        /// <typeparam name="S">Type disclosed as return type</typeparam>
+        /// <param name="excludeNone">None Name exclusion flag. Do not include if true</param>
+        /// <returns>List converted from T to T</returns>
+        protected static IReadOnlyList<S> CreateFriendlyNameListGeneric<S>(bool excludeNone) where S : FriendlyNameWrapper<TEnum>
+            => (!excludeNone
+                ? Enum.GetValues(typeof(TEnum)).OfType<TEnum>()
+                : Enum.GetValues(typeof(TEnum)).OfType<TEnum>().Where(a => a.ToString().ToLower() != NoneName.ToLower()))
+                .Select(a => (S)typeof(S).GetConstructor(new Type[] { typeof(TEnum) }).Invoke(new object[] { a }))
+                .ToList()
+                .AsReadOnly()
+                ;
+
+        /// <summary>
+        /// Creates a list of FriendlyNameWrapper.
+        /// </summary>
+        /// <param name="enums"></param>
+        /// <returns></returns>
+        public static IReadOnlyList<FriendlyNameWrapper<TEnum>> CreateList(IEnumerable<TEnum> enums)
         {
-            /// <inheritdoc/>
-            public override int Compare(FriendlyNameWrapper<T> x, FriendlyNameWrapper<T> y) => x.Value.ToString().CompareTo(y.Value.ToString());
+            // Keeps the order and any duplicates of the input sequence. A null sequence throws.
+            return enums
+                .Select(a => (FriendlyNameWrapper<TEnum>)typeof(FriendlyNameWrapper<TEnum>)
+                .GetConstructor(new Type[] { typeof(TEnum) })
+                .Invoke(new object[] { a }))
+                .ToList()
+                .AsReadOnly();
         }
 
         /// <summary>
-        /// Compares <see cref="FriendlyNameWrapper{T}"/> items by value.
+        /// Compares by Value, then by Friendly Name, for less than or greater than.
         /// </summary>
-        /// <typeparam name="T">Enum whose instances will be comparing by value.</typeparam>
-        public class ValueComparer<T> : Comparer<FriendlyNameWrapper<T>> where T : System.Enum
+        /// <param name="other">FriendlyNameWrapper object to compare.</param>
+        /// <returns>Returns an integer value that indicates less than (-1), equal (0) or greater than (1).</returns>
+        public int CompareTo(FriendlyNameWrapper<TEnum> other)
         {
-            /// <inheritdoc/>
-            public override int Compare(FriendlyNameWrapper<T> x, FriendlyNameWrapper<T> y) => x.Value.CompareTo(y.Value);
-        }
-    }
-
-    /// <summary>
-    /// This static class provided extensions to provide Enum sorting and creation capability.
-    /// </summary>
-    public static class FriendlyNameWrapperExtensions
-    {
-        /// <summary>
-        /// Name of the value that CreateList leaves out when asked to exclude None.
-        /// </summary>
-        public const string NoneName = "None";
-
-        /// <summary>
-        /// Converts this collection to a collection sorted by either the friendly name or the underlying value.
-        /// </summary>
-        /// <typeparam name="T">Type for which to build an collection of <see cref="FriendlyNameWrapper{T}"/>.</typeparam>
-        /// <param name="values">Collection to sort.</param>
-        /// <param name="sortByFriendlyName">If <see langword="true"/>, sort list by friendly name. If <see langword="false"/>, sort list by underlying value.</param>
-        /// <returns>Sorted list of type <see cref="FriendlyNameWrapper{T}"/></returns>
-        public static IReadOnlyList<FriendlyNameWrapper<T>> ToSortedList<T>(this IReadOnlyList<FriendlyNameWrapper<T>> values, bool sortByFriendlyName) where T : System.Enum
-        {
-            // The input is copied, so the caller's list is never reordered.
-            List<FriendlyNameWrapper<T>> lst = values.ToList();
-
-            if(sortByFriendlyName)
+            // Null sorts before any instance.
+            if (other is null)
             {
-                // List.Sort is unstable, so items that compare equal may come out in any order.
-                lst.Sort(new FriendlyNameWrapperComparers.FriendlyNameComparer<T>());
-            }
-            else
-            {
-                lst.Sort(new FriendlyNameWrapperComparers.ValueComparer<T>());
+                return 1;
             }
 
-            return lst;
+            // The enum value decides the order. The name only breaks ties between equal values, so
+            // wrappers of the same value can still be ordered consistently.
+            int valueCompare = Comparer<TEnum>.Default.Compare(Value, other.Value);
+            return valueCompare == 0 ? FriendlyName.CompareTo(other.FriendlyName) : valueCompare;
+        }
+        /// <summary>
+        /// Compares by Value, then by Friendly Name, for less than or greater than.
+        /// </summary>
+        /// <param name="obj">FriendlyNameWrapper object to compare.</param>
+        /// <returns>Returns an integer value that indicates less than (-1), equal (0) or greater than (1).</returns>
+        public int CompareTo(object obj)
+        {
+            // A null argument also fails this type test and throws ArgumentException here, not
+            // ArgumentNullException.
+            if (!(obj is FriendlyNameWrapper<TEnum> wrapper))
+            {
+                throw new ArgumentException("Object is not a FriendlyNameWrapper.", nameof(obj));
+            }
+
+            return CompareTo(wrapper);
         }
 
         /// <summary>
-        /// Converts this collection to a collection sorted by custom comparer.
+        /// Uses Friendly Name to compare equality.  FriendlyName and Value must be equal for the objects to be equal.
         /// </summary>
-        /// <typeparam name="T">Type for which to build an collection of <see cref="FriendlyNameWrapper{T}"/>.</typeparam>
-        /// <param name="values">Collection to sort.</param>
-        /// <param name="comparer">Instance of comparer to use to sort collection.</param>
-        /// <returns>Sorted list of type <see cref="FriendlyNameWrapper{T}"/>, where T is the type to compare as denoted by the 'comparer' parameter.</returns>
-        public static IReadOnlyList<FriendlyNameWrapper<T>> ToSortedList<T>(this IReadOnlyList<FriendlyNameWrapper<T>> values, Comparer<FriendlyNameWrapper<T>> comparer) where T : System.Enum
-        {
-            List<FriendlyNameWrapper<T>> lst = values.ToList();
-            lst.Sort(comparer);
-            return lst;
-        }
+        /// <param name="other">FriendlyNameWrapper to compare for equality.</param>
+        /// <returns>Returns true if objects are equal.</returns>
+        public bool Equals(FriendlyNameWrapper<TEnum> other) => ReferenceEquals(this, other) || (other is not null && Value.Equals(other.Value) && FriendlyName == other.FriendlyName);
 
         /// <summary>
-        /// Dynamically creates a list of friendly names of given type.
+        /// Uses Friendly Name to compare equality.  FriendlyName and Value must be equal for the objects to be equal.
         /// </summary>
-        /// <param name="type">Enum type for which to create a list.</param>
-        /// <param name="excludeNone">If <see langword="true"/>, the value named "None" is left out of the list.</param>
-        /// <returns>The list of friendly name wrappers for <paramref name="type"/>.</returns>
-        public static object CreateList(Type type, bool excludeNone)
+        /// <param name="obj">FriendlyNameWrapper to compare for equality.</param>
+        /// <returns>Returns true if objects are equal.</returns>
+        public override bool Equals(object obj) => this == obj || (obj is FriendlyNameWrapper<TEnum> wrapper && Equals(wrapper));
+
+        public override int GetHashCode()
         {
-            // The FriendlyNameWrapper<T> type's public static CreateList(bool) builds the list. A
-            // type that is not an enum fails the generic constraint in MakeGenericType.
-            return typeof(FriendlyNameWrapper<>).MakeGenericType(type).GetMethod("CreateList", new[] { typeof(bool) }).Invoke(null, new object[] { excludeNone });
+            // Value is mixed in before the multiply and FriendlyName after it, so the two fields
+            // are weighted differently. Both must stay in the hash because Equals compares both.
+            int hashCode = 1717333935;
+            hashCode += EqualityComparer<TEnum>.Default.GetHashCode(Value);
+            hashCode = (hashCode * -1521134295) + EqualityComparer<string>.Default.GetHashCode(FriendlyName);
+            return hashCode;
         }
+        #endregion
+
+        #region Operators
 
         /// <summary>
-        /// Extension method that retrieves a friendly name for the enum.
+        /// Implicitly convert from Enum to FriendlyNameWrapper
         /// </summary>
-        /// <typeparam name="TEnum">Enum instance to friendly-name.</typeparam>
-        /// <param name="enumeration">The enum whose value will be returned.</param>
-        /// <returns>The friendly name of the enum as a <see langword="string"/>.</returns>
-        public static string FriendlyName<TEnum>(this TEnum enumeration) where TEnum : System.Enum
+        /// <param name="value">Enum value to convert.</param>
+        public static implicit operator FriendlyNameWrapper<TEnum>(TEnum value) => new FriendlyNameWrapper<TEnum>(value);
+        /// <summary>
+        /// Implicitly convert from FriendlyNameWrapper to Enum
+        /// </summary>
+        /// <param name="value">FriendlyNameWrapper object to convert.</param>
+        public static implicit operator TEnum(FriendlyNameWrapper<TEnum> value)
         {
-            try
+            if (value is null)
             {
-                // A value without the attribute, which includes combined flags, makes this line
-                // throw, and the catch below returns the plain name instead.
-                return enumeration.GetAttribute<FriendlyNameAttribute>().FriendlyName;
+                throw new ArgumentNullException(nameof(value));
             }
-            catch(System.Exception)
-            {
-                // Any failure falls back to the enum's own ToString text, so this method never
-                // throws for a non-null value.
-                return enumeration.ToString();
-            }
+
+            return value.Value;
         }
+        /// <summary>
+        /// Compares objects.
+        /// </summary>
+        /// <param name="left">left side of expression.</param>
+        /// <param name="right">right side of expression.</param>
+        /// <returns>Returns true if objects are equal.</returns>
+        public static bool operator ==(FriendlyNameWrapper<TEnum> left, FriendlyNameWrapper<TEnum> right) => left is null ? right is null : left.Equals(right);
+
+        /// <summary>
+        /// Compares objects.
+        /// </summary>
+        /// <param name="left">left side of expression.</param>
+        /// <param name="right">right side of expression.</param>
+        /// <returns>Returns true if objects are not equal.</returns>
+        public static bool operator !=(FriendlyNameWrapper<TEnum> left, FriendlyNameWrapper<TEnum> right) => !(left == right);
+        /// <summary>
+        /// Null is treated as less than any instance. null &lt; x is true only when x is non-null.
+        /// </summary>
+        public static bool operator <(FriendlyNameWrapper<TEnum> left, FriendlyNameWrapper<TEnum> right) => left is object ? left.CompareTo(right) < 0 : (right is object);
+        /// <summary>
+        /// A null left side is less than or equal to anything, including another null.
+        /// </summary>
+        public static bool operator <=(FriendlyNameWrapper<TEnum> left, FriendlyNameWrapper<TEnum> right) => left is null || left.CompareTo(right) <= 0;
+        /// <summary>
+        /// A null left side is never greater than anything.
+        /// </summary>
+        public static bool operator >(FriendlyNameWrapper<TEnum> left, FriendlyNameWrapper<TEnum> right) => left is object && left.CompareTo(right) > 0;
+        /// <summary>
+        /// A null left side is greater than or equal only to another null.
+        /// </summary>
+        public static bool operator >=(FriendlyNameWrapper<TEnum> left, FriendlyNameWrapper<TEnum> right) => left is object ? left.CompareTo(right) >= 0 : (right is null);
+        #endregion
     }
 }
