@@ -41,9 +41,9 @@ namespace CyroVio.UIDialogUtil {
             // Starts at the outer exception and walks the InnerException chain, appending each
             // inner error with its message and full text; a chain of two inner errors adds two
             // blocks after the outer text.
-            for (Exception e2 = exception; e2.InnerException != null; e2 = e2.InnerException)
+            for (Exception current = exception; current.InnerException != null; current = current.InnerException)
             {
-                result.Append(Environment.NewLine + StringCache.bu(-1205061534) + e2.InnerException.Message + Environment.NewLine + e2.InnerException.ToString());
+                result.Append(Environment.NewLine + StringCache.bu(-1205061534) + current.InnerException.Message + Environment.NewLine + current.InnerException.ToString());
             }
             return result.ToString();
         }
