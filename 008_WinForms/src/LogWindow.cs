@@ -71,7 +71,7 @@ internal sealed class LogWindow : Form
 
     public static void ScrollToEnd(TextBox textBox)
     {
-        SendMessage(textBox.Handle, WM_VSCROLL, new IntPtr(SB_BOTTOM), new IntPtr(0));
+        SendMessage(textBox.Handle, WM_VSCROLL, new IntPtr(SB_BOTTOM), IntPtr.Zero);
     }
 
     private void LogWindow_FormClosing(object? sender, FormClosingEventArgs e)
